@@ -1,6 +1,20 @@
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
+    ''' <summary>
+    ''' Score slots per sheet row: six upper categories, the bonus and seven lower categories.
+    ''' </summary>
+    Private Const intCategories As Integer = 14
+
+    Public Property P1Name As String
+        Get
+            Return m_p1name
+        End Get
+        Set(ByVal value As String)
+            m_p1name = value
+        End Set
+    End Property
+
     Public Property P2Name As String
         Get
             Return m_p2name
@@ -380,7 +394,6 @@ Partial Public Class Main
     Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         bolWM5 = isWM5()
         FullForm()
-        MakeRoundButton(btnRoll)
         ' This recomputes SF from the form width, so 240 gives 1 and 480 gives 2. Anything wider
         ' is capped at 2 and the form is forced to 480x640 to match.
         SF = CInt(Me.Width / 240)
@@ -427,7 +440,7 @@ Partial Public Class Main
 
         'Display setttings
         If SetSettings("Read") = False Then
-            SetDefaults("Player 1", "Player 2", "", False, False)
+            SetDefaults("Player 1", "Player 2", "DEFAULT", False, False)
         End If
 
         ' arrScores is sized from these values, so TripPanels and intPlayers must be final before
@@ -436,6 +449,8 @@ Partial Public Class Main
         Panel = TripPanels * intPlayers
         ReDim arrScores(Panel, 15)
         FormInit()
+        ' Under Mono, adding the round button paints the form at once, so it comes after the ReDim.
+        MakeRoundButton(btnRoll)
 
         ' SetArrayInitValues runs again so the saved values are applied over fresh -1 markers.
         If ReadSaveFile(SaveFile) = True Then
