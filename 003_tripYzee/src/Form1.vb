@@ -684,13 +684,13 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtDBTo_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBTo_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBTo.GotFocus
 
         Me.btnRoll.Focus()
 
     End Sub
 
-    Private Sub txtTTo_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTTo_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTTo.GotFocus
 
         Me.btnRoll.Focus()
 
@@ -719,19 +719,19 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtDBB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBB.TextChanged
 
         Me.lblDB.Text = Me.txtDBB.Text()
 
     End Sub
 
-    Private Sub txtTB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTB_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTB.TextChanged
 
         Me.lblTB.Text = Me.txtTB.Text
 
     End Sub
 
-    Private Sub txtTTo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTTo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTTo.TextChanged
 
         Me.lblTTo.Text = Me.txtTTo.Text
 
@@ -743,7 +743,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtDBTo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBTo_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBTo.TextChanged
 
         Me.lblDTo.Text = Me.txtDBTo.Text
 
@@ -769,7 +769,7 @@ Partial Public Class Main
 
     End Function
 
-    Private Sub btnMsgClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub btnMsgClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnMsgClose.Click
 
         pnlMsg.Visible = False
 

@@ -458,9 +458,10 @@ Partial Public Class Main
             SetSavedDelegates(arrSaved)
             SetPrevious(arrSaved)
             DrawRolls(intRollCount)
-            mnuUndo.Enabled = False
             TripScoresInit()
         End If
+        ' Nothing can be undone until a score is entered, on a fresh start as on a resumed one.
+        mnuUndo.Enabled = False
 
         Dim intHold, i, j As Integer
         ' Visit each player's turn once so every sheet gets populated and drawn, then restore the
@@ -680,8 +681,9 @@ Partial Public Class Main
         pbxD4.Image = GetPicture(0)
         pbxD5.Image = GetPicture(0)
 
-        ' Lets the blank dice images paint before the turn moves on.
-        Application.DoEvents()
+        ' Lets the blank dice images paint before the turn moves on. Refresh paints without
+        ' running queued input, so a score box's own mouse-up is not taken inside its GotFocus.
+        Me.Refresh()
         btnRoll.Focus()
         If CheckCompleted(intPlayerTurn) = True Then
             bolPlayersFin(intPlayerTurn) = True

@@ -81,7 +81,7 @@ Partial Public Class Main
     ''' which is one above the row index: row 0 uses 1 and row 5 uses 6. Row 6 is skipped because it
     ''' is shown as the bonus.
     ''' </summary>
-    Private Sub txtDB1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB1.GotFocus
         If txtDB1.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -116,7 +116,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 1 of column 2 (or 5), scored with face 2.
     ''' </summary>
-    Private Sub txtDB2_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB2_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB2.GotFocus
         If txtDB2.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -144,7 +144,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 2 of column 2 (or 5), scored with face 3.
     ''' </summary>
-    Private Sub txtDB3_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB3_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB3.GotFocus
         If txtDB3.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -172,7 +172,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 3 of column 2 (or 5), scored with face 4.
     ''' </summary>
-    Private Sub txtdb4_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtdb4_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtdb4.GotFocus
         If txtdb4.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -200,7 +200,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 4 of column 2 (or 5), scored with face 5.
     ''' </summary>
-    Private Sub txtDB5_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB5_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB5.GotFocus
         If txtDB5.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -229,7 +229,7 @@ Partial Public Class Main
     ''' Row 5 of column 2 (or 5), scored with face 6. This is the last row that updates txtDBB and
     ''' lblDTT.
     ''' </summary>
-    Private Sub txtDB6_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB6_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB6.GotFocus
         If txtDB6.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -258,7 +258,7 @@ Partial Public Class Main
     ''' Lower-section handlers pass the row index itself to DiceTotal, so row 7 uses 7. They leave
     ''' txtDBB and lblDTT unchanged and refresh only the column total.
     ''' </summary>
-    Private Sub txtDB3K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB3K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB3K.GotFocus
         If txtDB3K.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -284,7 +284,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 8 of column 2 (or 5), with DiceTotal(8, False).
     ''' </summary>
-    Private Sub txtDB4K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDB4K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDB4K.GotFocus
         If txtDB4K.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -310,7 +310,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 9 of column 2 (or 5), with DiceTotal(9, False).
     ''' </summary>
-    Private Sub txtDBFH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBFH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBFH.GotFocus
         If txtDBFH.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -336,7 +336,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 10 of column 2 (or 5), with DiceTotal(10, False).
     ''' </summary>
-    Private Sub txtDBSS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBSS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBSS.GotFocus
         If txtDBSS.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -362,7 +362,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 11 of column 2 (or 5), with DiceTotal(11, False).
     ''' </summary>
-    Private Sub txtDBLS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBLS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBLS.GotFocus
         If txtDBLS.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -389,7 +389,7 @@ Partial Public Class Main
     ''' Same locking rule as txtSYZ, applied to row 12 of column 2 (or 5). Box text is ignored; only
     ''' the stored score, TripPanels and BolYBonus decide.
     ''' </summary>
-    Private Sub txtDBYZ_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBYZ_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBYZ.GotFocus
         If intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -424,7 +424,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 13 of column 2 (or 5), with the same empty-text and roll-count gate as txtSCH.
     ''' </summary>
-    Private Sub txtDBCH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtDBCH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtDBCH.GotFocus
         If txtDBCH.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 2
             Dim intRowTotal(15) As Integer
@@ -451,7 +451,7 @@ Partial Public Class Main
     ''' Row 0 of column 3 (or 6), scored with face 1. This updates txtTTo, txtTB and lblTTT in the
     ''' same order as the DB column.
     ''' </summary>
-    Private Sub txtT1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT1.GotFocus
         If txtT1.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 3
             Dim intRowTotal(15) As Integer
@@ -480,7 +480,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 1 of column 3 (or 6), scored with face 2.
     ''' </summary>
-    Private Sub txtT2_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT2_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT2.GotFocus
         If txtT2.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 3
             Dim intRowTotal(15) As Integer
@@ -508,7 +508,7 @@ Partial Public Class Main
     ''' <summary>
     ''' Row 2 of column 3 (or 6), scored with face 3.
     ''' </summary>
-    Private Sub txtT3_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT3_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT3.GotFocus
         If txtT3.Text = "" And intRollCount > 0 Then
             Dim intCol As Integer = 3
             Dim intRowTotal(15) As Integer

@@ -9,7 +9,7 @@ Partial Public Class Main
 
 #Region " EVENT HANDLERS FOR UPPER SECTION "
 
-    Private Sub txtT4_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT4_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT4.GotFocus
 
         ' An empty box means not yet scored, and no box may be scored before the first roll of the
         ' turn. Otherwise focus goes back to btnRoll, so the box is never typed into.
@@ -60,7 +60,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtT5_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT5_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT5.GotFocus
 
         If txtT5.Text = "" And intRollCount > 0 Then
 
@@ -98,7 +98,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtT6_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT6_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT6.GotFocus
 
         If txtT6.Text = "" And intRollCount > 0 Then
 
@@ -136,7 +136,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtT3K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT3K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT3K.GotFocus
 
         If txtT3K.Text = "" And intRollCount > 0 Then
 
@@ -175,7 +175,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtT4K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtT4K_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT4K.GotFocus
 
         If txtT4K.Text = "" And intRollCount > 0 Then
 
@@ -212,7 +212,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtTFH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTFH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTFH.GotFocus
 
         If txtTFH.Text = "" And intRollCount > 0 Then
 
@@ -249,7 +249,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtTSS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTSS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTSS.GotFocus
 
         If txtTSS.Text = "" And intRollCount > 0 Then
 
@@ -286,7 +286,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtTLS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTLS_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTLS.GotFocus
 
         If txtTLS.Text = "" And intRollCount > 0 Then
 
@@ -323,7 +323,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtTYZ_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTYZ_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTYZ.GotFocus
 
         ' Unlike the other boxes there is no empty-text check. A yahtzee box already holding a
         ' positive score is scored again only when BolYBonus is set and TripPanels isn't 3.
@@ -372,7 +372,7 @@ Partial Public Class Main
 
     End Sub
 
-    Private Sub txtTCH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub txtTCH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtTCH.GotFocus
 
         If txtTCH.Text = "" And intRollCount > 0 Then
 
@@ -425,7 +425,7 @@ Partial Public Class Main
         Dim DiceImg0 As Bitmap
         ' dice0.gif is optional; without it the result is Nothing and GetPicture falls back to the
         ' built-in blank face.
-        Dim fileName0 As String = fullappPath & "\dice0.gif"
+        Dim fileName0 As String = IO.Path.Combine(fullappPath, "dice0.gif")
 
         DiceImg0 = CreateBitmapFromFile(Nothing, fileName0)
 
@@ -448,10 +448,9 @@ Partial Public Class Main
         Else
             If (skinPath <> "DEFAULT") Then
 
-                ' skinPath is appended with no separator, so it must start with a backslash:
-                ' "\classic" gives ...\skins\classic\dice3.gif. Trim turns the number into text
-                ' with no leading space.
-                Dim fileName As String = fullappPath & "\skins" & skinPath & "\dice" & Trim(Number) & ".gif"
+                ' skinPath starts with a backslash: "\classic" gives skins/classic/dice3.gif in the
+                ' program's folder. Trim turns the number into text with no leading space.
+                Dim fileName As String = IO.Path.Combine(fullappPath, "skins", skinPath.TrimStart("\"c), "dice" & Trim(Number) & ".gif")
                 DiceImg = CreateBitmapFromFile(Nothing, fileName)
 
                 If DiceImg Is Nothing Then

@@ -144,19 +144,18 @@ Partial Public Class Main
     Private m_CPname As String
     Private TripPanels As Int32 = 1
     ''' <summary>
-    ''' These paths are worked out once, when the form is built, from where the running assembly was
-    ''' loaded.
+    ''' These paths are worked out once, when the form is built, from the file the running assembly
+    ''' was loaded from.
     ''' </summary>
-    Dim fullappname As String = System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase
+    Dim fullappname As String = System.Reflection.Assembly.GetExecutingAssembly().Location
     Dim fullappPath As String = System.IO.Path.GetDirectoryName(fullappname)
     Dim skinPath As String = "DEFAULT"
     ''' <summary>
-    ''' The save, high-score and option files all sit in the application's folder, and their names
-    ''' are joined on with a backslash.
+    ''' The save, high-score and option files all sit in the application's folder.
     ''' </summary>
-    Dim SaveFile As String = fullappPath & "\sav0"
-    Dim HSFile As String = fullappPath & "\hsco"
-    Dim OptFile As String = fullappPath & "\opt"
+    Dim SaveFile As String = IO.Path.Combine(fullappPath, "sav0")
+    Dim HSFile As String = IO.Path.Combine(fullappPath, "hsco")
+    Dim OptFile As String = IO.Path.Combine(fullappPath, "opt")
 #End Region
 
     Private intTop As Integer

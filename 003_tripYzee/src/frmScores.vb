@@ -23,10 +23,10 @@ Public Class frmScores
         Dim DScore2 As Int32
         Dim TScore2 As Int32
     End Structure
-    Dim fullappname As String = System.Reflection.Assembly.GetExecutingAssembly().GetName().CodeBase
+    Dim fullappname As String = System.Reflection.Assembly.GetExecutingAssembly().Location
     Dim fullappPath As String = System.IO.Path.GetDirectoryName(fullappname)
-    Dim HiScoreFile As String = fullappPath & "\" & "hsco"
-    Dim TopScoreFile As String = fullappPath & "\" & "tsco"
+    Dim HiScoreFile As String = IO.Path.Combine(fullappPath, "hsco")
+    Dim TopScoreFile As String = IO.Path.Combine(fullappPath, "tsco")
     Dim Names(2) As String
     Dim Score(10) As Int32
     Dim b_display As Boolean

@@ -9,6 +9,7 @@ Public Class StartTests
             Assert.Equal("0", frm.txtSTo.Text)
             Assert.Equal("", frm.txtS1.Text)
             Assert.NotNull(frm.pbxD1.Image)
+            Assert.Equal("DEFAULT", TestGame.GetField(frm, "skinPath"))
             Assert.True(frm.Controls.OfType(Of GradientFilledButton)().Any())
         End Using
     End Sub
