@@ -22,7 +22,7 @@ namespace Caver {
         #region app own code
 
         public static string StartupPath {
-            get { return Path.GetDirectoryName(Assembly.GetCallingAssembly().GetName().CodeBase); }
+            get { return Path.GetDirectoryName(Assembly.GetCallingAssembly().Location); }
         }
         private bool _fExitAppOnClose = true;
         public string sLevel = "";
@@ -88,9 +88,9 @@ namespace Caver {
 
             int iNr = 0;
 
-            if (File.Exists(StartupPath + @"\highscore.xml")) {
+            if (File.Exists(StartupPath + @"/highscore.xml")) {
 
-                XmlTextReader r = new XmlTextReader(StartupPath + @"\highscore.xml");
+                XmlTextReader r = new XmlTextReader(StartupPath + @"/highscore.xml");
 
                 while (r.Read()) {
                     r.MoveToElement();
@@ -382,7 +382,7 @@ namespace Caver {
             settings.Indent = true;
             settings.IndentChars = "   ";
 
-            using (XmlWriter w = XmlWriter.Create(StartupPath + @"\highscore_new.xml", settings)) {
+            using (XmlWriter w = XmlWriter.Create(StartupPath + @"/highscore_new.xml", settings)) {
                 w.WriteStartElement("Highscore");
 
                 w.WriteElementString("Playername", this.txtName.Text);
@@ -409,9 +409,9 @@ namespace Caver {
                 string sTmpPosi = "";
                 string sTmpPkte = "";
 
-                if (File.Exists(StartupPath + @"\highscore.xml")) {
+                if (File.Exists(StartupPath + @"/highscore.xml")) {
 
-                    XmlTextReader r = new XmlTextReader(StartupPath + @"\highscore.xml");
+                    XmlTextReader r = new XmlTextReader(StartupPath + @"/highscore.xml");
 
                     while (r.Read()) {
                         r.MoveToElement();
@@ -448,11 +448,11 @@ namespace Caver {
                 w.Close();
             }
 
-            if (File.Exists(StartupPath + @"\highscore.xml")) {
-                File.Delete(StartupPath + @"\highscore.xml");
+            if (File.Exists(StartupPath + @"/highscore.xml")) {
+                File.Delete(StartupPath + @"/highscore.xml");
             }
-            if (File.Exists(StartupPath + @"\highscore_new.xml")) {
-                File.Move(StartupPath + @"\highscore_new.xml", StartupPath + @"\highscore.xml");
+            if (File.Exists(StartupPath + @"/highscore_new.xml")) {
+                File.Move(StartupPath + @"/highscore_new.xml", StartupPath + @"/highscore.xml");
             }
         }
 
@@ -500,7 +500,7 @@ namespace Caver {
                     sNr = "00" + System.Convert.ToString(i);
                 }
 
-                if (!File.Exists(StartupPath + @"\gfx\" + this.sLevel + @"\" + sNr + @".png")) {
+                if (!File.Exists(StartupPath + @"/gfx/" + this.sLevel + @"/" + sNr + @".png")) {
                     break;
                 } else {
 
@@ -508,7 +508,7 @@ namespace Caver {
                         img.Dispose();
                     }
 
-                    img = new Bitmap(StartupPath + @"\gfx\" + this.sLevel + @"\" + sNr + @".png");
+                    img = new Bitmap(StartupPath + @"/gfx/" + this.sLevel + @"/" + sNr + @".png");
 
                     HashC[0] = img.GetPixel(80, 100);
                     HashC[1] = img.GetPixel(160, 200);
@@ -540,7 +540,7 @@ namespace Caver {
             PostData += "score:" + this.lblScore.Text + "\r\n";
             PostData += "version:" + this.MotherMother.myVersion + "\r\n";
 
-            string PostData2 = Crypto.encrypt3des(PostData, KeySeed);
+            string PostData2 = GInvaders.Crypto.encrypt3des(PostData, KeySeed);
 
             this.lblStatus.Text = "Status: sending data to server...";
             string homepage = this.PostSubmit(PostData2, submitUrl);

@@ -74,7 +74,7 @@ namespace Caver
         {
             get
             {
-                return Path.GetDirectoryName(Assembly.GetCallingAssembly().GetName().CodeBase);
+                return Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
             }
         }
 
@@ -121,7 +121,7 @@ namespace Caver
         private int CurImage1 = 1;
         private int CurImage2 = 2;
 
-        private Caver.Sensors.IGSensor mySensor = Caver.Sensors.GSensorFactory.CreateGSensor();
+        private Sensors.IGSensor mySensor = Sensors.GSensorFactory.CreateGSensor();
 
         /// <summary>
         /// Screen X of the level's start edge. It decreases by Velocity on every move tick.
@@ -191,7 +191,7 @@ namespace Caver
             return ball;
         }
 
-        private Ball ApplyDevicePhysics(Caver.Sensors.GVector gVector, Ball ball, int millisecondsElapsed)
+        private Ball ApplyDevicePhysics(Sensors.GVector gVector, Ball ball, int millisecondsElapsed)
         {
             // Dividing by the start form's constant sets how strongly tilt turns into
             // acceleration. The Z component is carried along but never used by the physics below.
@@ -645,21 +645,21 @@ namespace Caver
             this.myBall.Position = new Vector2D(0, this.FullArea.Height / 2);
             this.myBall.Velocity = new Vector2D(0, 0);
 
-            if (Directory.Exists(StartupPath + "\\gfx\\" + this.sLevel + "\\Textures"))
+            if (Directory.Exists(StartupPath + "/gfx/" + this.sLevel + "/Textures"))
             {
-                this.Texture = "Textures\\";
+                this.Texture = "Textures/";
             }
 
-            if (File.Exists(StartupPath + "\\gfx\\" + this.sLevel + "\\" + this.Texture + "000.png"))
+            if (File.Exists(StartupPath + "/gfx/" + this.sLevel + "/" + this.Texture + "000.png"))
             {
-                this.StartImage = new Bitmap(StartupPath + "\\gfx\\" + this.sLevel + "\\" + this.Texture + "000.png");
+                this.StartImage = new Bitmap(StartupPath + "/gfx/" + this.sLevel + "/" + this.Texture + "000.png");
             }
 
             var ass = Assembly.GetExecutingAssembly();
 
-            if (File.Exists(StartupPath + "\\gfx\\" + sLevel + "\\ball.png"))
+            if (File.Exists(StartupPath + "/gfx/" + sLevel + "/ball.png"))
             {
-                this.BallImage = new Bitmap(StartupPath + "\\gfx\\" + sLevel + "\\ball.png");
+                this.BallImage = new Bitmap(StartupPath + "/gfx/" + sLevel + "/ball.png");
             }
             else
             {
@@ -768,7 +768,7 @@ namespace Caver
                         strFilename = "00" + Convert.ToString(i) + ".png";
                     }
                 }
-                if (File.Exists(StartupPath + "\\gfx\\" + this.sLevel + "\\" + strFilename))
+                if (File.Exists(StartupPath + "/gfx/" + this.sLevel + "/" + strFilename))
                 {
 
                     iMax = i;
@@ -800,20 +800,20 @@ namespace Caver
                     }
                 }
 
-                if (File.Exists(StartupPath + "\\gfx\\" + this.sLevel + "\\" + strFilename))
+                if (File.Exists(StartupPath + "/gfx/" + this.sLevel + "/" + strFilename))
                 {
 
-                    this.bImages[i] = new Bitmap(StartupPath + "\\gfx\\" + this.sLevel + "\\" + strFilename);
+                    this.bImages[i] = new Bitmap(StartupPath + "/gfx/" + this.sLevel + "/" + strFilename);
 
                     // When no texture exists, the drawn image is a second bitmap loaded from the
                     // same file as the collision map.
-                    if (File.Exists(StartupPath + "\\gfx\\" + this.sLevel + "\\textures\\" + strFilename))
+                    if (File.Exists(StartupPath + "/gfx/" + this.sLevel + "/textures/" + strFilename))
                     {
-                        this.aImages[i] = new Bitmap(StartupPath + "\\gfx\\" + this.sLevel + "\\textures\\" + strFilename);
+                        this.aImages[i] = new Bitmap(StartupPath + "/gfx/" + this.sLevel + "/textures/" + strFilename);
                     }
                     else
                     {
-                        this.aImages[i] = new Bitmap(StartupPath + "\\gfx\\" + this.sLevel + "\\" + strFilename);
+                        this.aImages[i] = new Bitmap(StartupPath + "/gfx/" + this.sLevel + "/" + strFilename);
                     }
                     if (this.prgPreload.Maximum >= i && this.prgPreload.Minimum <= i)
                     {

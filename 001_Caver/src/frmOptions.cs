@@ -5,7 +5,6 @@ using System.Windows.Forms;
 using System.IO;
 using System.Reflection;
 using System.Xml;
-using Microsoft.WindowsMobile.Status;
 using Microsoft.WindowsCE.Forms;
 
 namespace Caver
@@ -20,7 +19,7 @@ namespace Caver
         {
             get
             {
-                return Path.GetDirectoryName(Assembly.GetCallingAssembly().GetName().CodeBase);
+                return Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
             }
         }
         public frmOptions()
@@ -54,7 +53,7 @@ namespace Caver
             }
         }
 
-        private void SaveOptions()
+        internal void SaveOptions()
         {
             // The file is overwritten on each save, so the calibration values this form doesn't
             // edit must be written too.
@@ -93,7 +92,7 @@ namespace Caver
             opt3.InnerText = "calz";
             root.SelectSingleNode("option4").Attributes.Append(opt3);
 
-            doc.Save(StartupPath + @"\settings.xml");
+            doc.Save(StartupPath + @"/settings.xml");
         }
 
         private void pictOK_Click(object sender, EventArgs e)

@@ -56,7 +56,7 @@ namespace Caver
 			{
 				// Resolves from the assembly that calls this getter, so calls made inside frmStart
 				// resolve to this game's directory.
-				return System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetCallingAssembly().GetName().CodeBase);
+				return System.IO.Path.GetDirectoryName(System.Reflection.Assembly.GetCallingAssembly().Location);
 			}
 		}
 		#endregion
@@ -152,26 +152,26 @@ namespace Caver
 
 			// Each subfolder of gfx is one level, numbered in the order GetDirectories returns
 			// them.
-			string[] dirs = System.IO.Directory.GetDirectories(StartupPath + "\\gfx\\") ;
+			string[] dirs = System.IO.Directory.GetDirectories(StartupPath + "/gfx/") ;
 			LevelCount = 0 ;
 			foreach( string dir in dirs )
 			{
 				LevelCount ++ ;
 				PictureBox tmpThumb = new PictureBox() ;
-				if( System.IO.File.Exists( dir + "\\" + "Thumb.png" ) == false )
+				if( System.IO.File.Exists( dir + "/" + "Thumb.png" ) == false )
 				{
 					// A level without its own Thumb.png uses the shared NoThumb.png from the gfx
 					// root.
-					tmpThumb.Image = new Bitmap( StartupPath + "\\gfx\\" + "NoThumb.png" ) ;
+					tmpThumb.Image = new Bitmap( StartupPath + "/gfx/" + "NoThumb.png" ) ;
 				}
 				else
 				{
-					tmpThumb.Image = new Bitmap( dir + "\\" + "Thumb.png" ) ;
+					tmpThumb.Image = new Bitmap( dir + "/" + "Thumb.png" ) ;
 				}
 				// Only the folder name is kept. It is used as the title, the description path and
 				// the highscore key. The array holds at most 30000 levels; one more folder throws
 				// IndexOutOfRangeException.
-				LevelTags[LevelCount-1] = dir.Replace( StartupPath + "\\gfx\\", "" ) ;
+				LevelTags[LevelCount-1] = System.IO.Path.GetFileName( dir ) ;
 
 				// The 1-based level number as a string. tmrResize_Tick and PreviewPics_Click parse
 				// it back.
@@ -233,10 +233,10 @@ namespace Caver
 		private void LoadOptions()
 		{
 			string myDifficulty = "medium";
-			if( System.IO.File.Exists( StartupPath + "\\settings.xml" ) == true )
+			if( System.IO.File.Exists( StartupPath + "/settings.xml" ) == true )
 			{
 				XmlDocument xmlOptDoc = new XmlDocument();
-				xmlOptDoc.Load( StartupPath + "\\settings.xml" );
+				xmlOptDoc.Load( StartupPath + "/settings.xml" );
 				XmlElement xmlOptRoot = xmlOptDoc.DocumentElement;
 				foreach( XmlNode xmlOptNode in xmlOptRoot.ChildNodes )
 				{
@@ -280,10 +280,10 @@ namespace Caver
 			lblTitle.Text = LevelTags[LevelCurrent - 1];
 			
 			// Description
-			if( System.IO.File.Exists( StartupPath + "\\gfx\\" + LevelTags[LevelCurrent - 1] + "\\description.xml" ) == true )
+			if( System.IO.File.Exists( StartupPath + "/gfx/" + LevelTags[LevelCurrent - 1] + "/description.xml" ) == true )
 			{
 				XmlDocument xmlDesc = new XmlDocument() ;
-				xmlDesc.Load( StartupPath + "\\gfx\\" + LevelTags[LevelCurrent - 1] + "\\description.xml" ) ;
+				xmlDesc.Load( StartupPath + "/gfx/" + LevelTags[LevelCurrent - 1] + "/description.xml" ) ;
 				XmlElement xmlDescRoot = xmlDesc.DocumentElement ;
 				foreach( XmlNode xmlDescNode in xmlDescRoot.ChildNodes )
 				{
@@ -297,7 +297,7 @@ namespace Caver
 			}
 			
 			// Highscore
-			if( System.IO.File.Exists( StartupPath + "\\highscore.xml" ) == true )
+			if( System.IO.File.Exists( StartupPath + "/highscore.xml" ) == true )
 			{
 				int HighscoreCounter = 0 ;
 				XmlDocument xmlScore = new XmlDocument() ;
@@ -305,7 +305,7 @@ namespace Caver
 				// Added whenever the file exists, even when no entry matches this level.
 				lblPreview.Text += "Highscore: ";
 
-				xmlScore.Load( StartupPath + "\\highscore.xml" ) ;
+				xmlScore.Load( StartupPath + "/highscore.xml" ) ;
 				XmlElement xmlScoreRoot = xmlScore.DocumentElement ;
 				foreach( XmlNode xmlScoreNode in xmlScoreRoot.ChildNodes )
 				{

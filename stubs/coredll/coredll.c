@@ -1,0 +1,30 @@
+/*
+ * Stand-in for Windows CE's coredll.dll, built as libcoredll.so and copied beside each game's exe.
+ * Only the functions that the games import and call: there is no power manager or idle timer on
+ * this machine, and the screen is a desktop's at 96 dots per inch.
+ */
+#include <stdint.h>
+
+#define LOGPIXELSX 88
+#define LOGPIXELSY 90
+
+/* Power requirement for a device (the backlight): granted, with a dummy handle. */
+void *SetPowerRequirement(const uint16_t *device, int state, uint32_t flags, void *system_state, uint64_t state_flags)
+{
+    (void)device; (void)state; (void)flags; (void)system_state; (void)state_flags;
+    return (void *)1;
+}
+
+/* Keeps the device from suspending: nothing suspends here. */
+void SystemIdleTimerReset(void)
+{
+}
+
+/* Device capabilities of a display context: the pixels per logical inch. */
+int GetDeviceCaps(void *hdc, int index)
+{
+    (void)hdc;
+    if (index == LOGPIXELSX || index == LOGPIXELSY)
+        return 96;
+    return 0;
+}
