@@ -240,7 +240,7 @@ namespace Caver
                 if ((this.myBackBuffer == null) || ((this.myBackBuffer.Width != this.FullArea.Width) || (this.myBackBuffer.Height != this.FullArea.Height)))
                 {
                     this.DisposeBackBuffer();
-                    this.myBackBuffer = new Bitmap(this.FullArea.Width, this.FullArea.Height, PixelFormat.Format16bppRgb565);
+                    this.myBackBuffer = new Bitmap(this.FullArea.Width, this.FullArea.Height, PixelFormat.Format32bppRgb);
                     this.myBackBufferGraphics = Graphics.FromImage(this.myBackBuffer);
                 }
             }
@@ -396,7 +396,7 @@ namespace Caver
                     pictPause.Image = Caver.Images.imgNone;
 
                     pictBack.Enabled = false;
-                    pictPause.Image = Caver.Images.imgNone;
+                    pictBack.Image = Caver.Images.imgNone;
                     tmrMove.Enabled = false;
                     // Distance is the ball's X position measured from the level's start at cx,
                     // divided by RatioX to get unscaled level pixels. For example, cx = -1000, X =
@@ -463,18 +463,18 @@ namespace Caver
                                 cColor = bImages[CurImage1].GetPixel(x - iCX - iCons, y);
                                 // Any colour other than these three is wall, so antialiased or
                                 // off-shade pixels count as a crash.
-                                if (cColor != Color.White && cColor != Color.FromArgb(255, 0, 0) && cColor != Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     return true;
                                 }
                                 // Slo and Acc are overwritten only when a pixel is actually
                                 // sampled. A point outside both images leaves them as they were.
-                                if (cColor == Color.FromArgb(255, 0, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(255, 0, 0).ToArgb())
                                 {
                                     Slo = true;
                                 }
                                 else Slo = false;
-                                if (cColor == Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     Acc = true;
                                 }
@@ -486,16 +486,16 @@ namespace Caver
                             if (x - iCX - iCons - bImages[CurImage1].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage1].Width) <= bImages[CurImage2].Width && y <= bImages[CurImage2].Height)
                             {
                                 cColor = bImages[CurImage2].GetPixel(x - iCX - iCons - bImages[CurImage1].Width, y);
-                                if (cColor != Color.White && cColor != Color.FromArgb(255, 0, 0) && cColor != Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     return true;
                                 }
-                                if (cColor == Color.FromArgb(255, 0, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(255, 0, 0).ToArgb())
                                 {
                                     Slo = true;
                                 }
                                 else Slo = false;
-                                if (cColor == Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     Acc = true;
                                 }
@@ -511,16 +511,16 @@ namespace Caver
                             if (x - iCX - iCons >= 0 && y >= 0 && (x - iCX - iCons) <= bImages[CurImage2].Width && y <= bImages[CurImage2].Height)
                             {
                                 cColor = bImages[CurImage2].GetPixel(x - iCX - iCons, y);
-                                if (cColor != Color.White && cColor != Color.FromArgb(255, 0, 0) && cColor != Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     return true;
                                 }
-                                if (cColor == Color.FromArgb(255, 0, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(255, 0, 0).ToArgb())
                                 {
                                     Slo = true;
                                 }
                                 else Slo = false;
-                                if (cColor == Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     Acc = true;
                                 }
@@ -532,16 +532,16 @@ namespace Caver
                             if (x - iCX - iCons - bImages[CurImage2].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage2].Width) <= bImages[CurImage1].Width && y <= bImages[CurImage1].Height)
                             {
                                 cColor = bImages[CurImage1].GetPixel(x - iCX - iCons - bImages[CurImage2].Width, y);
-                                if (cColor != Color.White && cColor != Color.FromArgb(255, 0, 0) && cColor != Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     return true;
                                 }
-                                if (cColor == Color.FromArgb(255, 0, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(255, 0, 0).ToArgb())
                                 {
                                     Slo = true;
                                 }
                                 else Slo = false;
-                                if (cColor == Color.FromArgb(0, 255, 0))
+                                if (cColor.ToArgb() == Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     Acc = true;
                                 }

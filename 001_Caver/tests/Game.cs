@@ -60,6 +60,30 @@ namespace Caver.Tests
             return Application.OpenForms.OfType<T>().LastOrDefault();
         }
 
+        /// <summary>
+        /// Runs act, which opens a modal dialog or message box, and returns its texts after closing it.
+        /// </summary>
+        public static string MessageOf(Action act)
+        {
+            string text = null;
+            Form[] before = Application.OpenForms.Cast<Form>().ToArray();
+            Timer timer = new Timer { Interval = 50 };
+            timer.Tick += (s, e) =>
+            {
+                Form box = Application.OpenForms.Cast<Form>().FirstOrDefault(f => !before.Contains(f) && f.Modal && f.Visible);
+                if (box == null) return;
+                timer.Stop();
+                // Mono's message box paints its text itself and keeps it in a field.
+                text = string.Join("|", box.GetType().GetFields(Flags).Where(f => f.FieldType == typeof(string)).Select(f => (string)f.GetValue(box))
+                    .Concat(box.Controls.Cast<Control>().Select(c => c.Text)));
+                box.Close();
+            };
+            timer.Start();
+            act();
+            timer.Dispose();
+            return text;
+        }
+
         /// <summary>Pumps messages until the condition holds or the time runs out.</summary>
         public static bool WaitFor(Func<bool> condition, int milliseconds = 10000)
         {
@@ -71,6 +95,47 @@ namespace Caver.Tests
                 System.Threading.Thread.Sleep(10);
             }
             return true;
+        }
+    }
+}
+
+namespace Caver.Tests
+{
+    using System.Drawing;
+
+    public static class Play
+    {
+        /// <summary>Holds the tilt stand-in level: the pointer at the centre of the screen.</summary>
+        public static void Level()
+        {
+            Rectangle s = Screen.PrimaryScreen.Bounds;
+            Cursor.Position = new Point(s.Width / 2, s.Height / 2);
+        }
+
+        /// <summary>Taps Start and waits until the level has loaded and scrolls.</summary>
+        public static frmMain StartLevel(frmStart start)
+        {
+            Level();
+            Game.MouseDown(Game.Get<PictureBox>(start, "pictStart"));
+            frmMain main = Game.Open<frmMain>();
+            Assert.True(Game.WaitFor(() => Game.Get<Timer>(main, "tmrMove").Enabled));
+            return main;
+        }
+
+        /// <summary>Scrolls the level to the ball, tilts the phone forward and waits for the crash and the high-score form.</summary>
+        public static frmHighscore CrashIntoTheWall(frmMain main)
+        {
+            Game.Set(main, "cx", 0);
+            Rectangle s = Screen.PrimaryScreen.Bounds;
+            Cursor.Position = new Point(s.Width / 2, 0);
+            Assert.True(Game.WaitFor(() => Game.Open<frmHighscore>() != null, 20000));
+            Level();
+            return Game.Open<frmHighscore>();
+        }
+
+        public static void CloseAll()
+        {
+            foreach (Form f in Application.OpenForms.Cast<Form>().ToArray()) f.Dispose();
         }
     }
 }

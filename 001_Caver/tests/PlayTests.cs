@@ -1,0 +1,160 @@
+using System;
+using System.Drawing;
+using System.IO;
+using System.Windows.Forms;
+using Xunit;
+
+namespace Caver.Tests
+{
+    public class PlayTests : IDisposable
+    {
+        public void Dispose() { Play.CloseAll(); }
+
+        [Fact]
+        public void StartScrollsTheLevelAtTheDifficultysSpeedAndTheDistanceGrows()
+        {
+            frmStart start = Game.Start();
+            frmMain main = Play.StartLevel(start);
+            Assert.False(start.Visible);
+            Assert.Equal((int)(4 * start.RatioX + 0.5), Game.Get<int>(main, "Velocity"));
+            int cx = Game.Get<int>(main, "cx");
+            Assert.True(Game.WaitFor(() => Game.Get<int>(main, "cx") < cx - 10));
+        }
+
+        [Fact]
+        public void TheBallFollowsTheTiltLessTheCalibration()
+        {
+            frmStart start = Game.Start();
+            Rectangle s = Screen.PrimaryScreen.Bounds;
+            start.CalY = 4.9;
+            frmMain main = Play.StartLevel(start);
+            // The pointer a quarter screen down is a tilt of 4.9 m/s^2: the calibration cancels it.
+            Cursor.Position = new Point(s.Width / 2, s.Height * 3 / 4);
+            object ball = Game.Get<object>(main, "myBall");
+            double y0 = PositionY(ball);
+            Game.WaitFor(() => false, 1000);
+            Assert.InRange(PositionY(Game.Get<object>(main, "myBall")), y0 - 1, y0 + 1);
+            // Tilted further down, the ball rolls down.
+            Cursor.Position = new Point(s.Width / 2, s.Height - 1);
+            Assert.True(Game.WaitFor(() => PositionY(Game.Get<object>(main, "myBall")) > y0 + 20));
+        }
+
+        private static double PositionY(object ball)
+        {
+            object pos = ball.GetType().GetField("Position").GetValue(ball);
+            return (double)pos.GetType().GetField("Y").GetValue(pos);
+        }
+
+        [Fact]
+        public void WhiteIsFreeRedSlowsGreenSpeedsAndAnyOtherColourIsWall()
+        {
+            frmStart start = Game.Start();
+            frmMain main = Play.StartLevel(start);
+            Game.Get<Timer>(main, "tmrMove").Enabled = false;
+            Rectangle area = Game.Get<Rectangle>(main, "FullArea");
+            Bitmap map1 = Game.Get<Bitmap[]>(main, "bImages")[1];
+            double fx = (double)map1.Width / area.Width, fy = (double)map1.Height / area.Height;
+            // The level scrolled by one map, so the screen shows Tunnel's 002.png: red at
+            // (100-180, 200-300), green at (300-380, 340-440), white corridor 200-440.
+            Game.Set(main, "cx", -(int)Math.Ceiling(map1.Width / fx));
+            Func<int, int, object[]> at = (px, py) => new object[] { (int)((px + 8) / fx), (int)(py / fy) };
+            Func<int, int, bool> crash = (px, py) => (bool)main.GetType().GetMethod("CheckCrash", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(main, at(px, py));
+
+            Assert.False(crash(240, 400));
+            Assert.False(Game.Get<bool>(main, "Slo") || Game.Get<bool>(main, "Acc"));
+            Assert.False(crash(140, 250));
+            Assert.True(Game.Get<bool>(main, "Slo"));
+            Assert.False(crash(340, 400));
+            Assert.True(Game.Get<bool>(main, "Acc"));
+            Assert.False(Game.Get<bool>(main, "Slo"));
+            Assert.True(crash(240, 100));
+        }
+
+        [Fact]
+        public void ACrashEndsTheRoundWithTheDistanceAsScore()
+        {
+            frmStart start = Game.Start();
+            frmMain main = Play.StartLevel(start);
+            frmHighscore high = Play.CrashIntoTheWall(main);
+            Assert.False(Game.Get<Timer>(main, "tmrMove").Enabled);
+            Assert.Same(Images.imgNone, Game.Get<PictureBox>(main, "pictBack").Image);
+            Assert.Same(Images.imgNone, Game.Get<PictureBox>(main, "pictPause").Image);
+            long score = Game.Get<long>(main, "HighScore");
+            Assert.True(score > 0);
+            Assert.Equal(score, high.iHighscore);
+            Assert.Equal(Convert.ToString(score), Game.Get<Label>(high, "lblScore").Text);
+        }
+
+        [Fact]
+        public void PauseStopsTheScrollResumeGoesOnAndBackReturnsToTheStartScreen()
+        {
+            frmStart start = Game.Start();
+            frmMain main = Play.StartLevel(start);
+            PictureBox pause = Game.Get<PictureBox>(main, "pictPause");
+            Game.Click(pause);
+            Assert.Same(Images.imgResume, pause.Image);
+            int cx = Game.Get<int>(main, "cx");
+            Game.WaitFor(() => false, 300);
+            Assert.Equal(cx, Game.Get<int>(main, "cx"));
+            Game.Click(pause);
+            Assert.Same(Images.imgPause, pause.Image);
+            Assert.True(Game.WaitFor(() => Game.Get<int>(main, "cx") < cx));
+            Game.Click(Game.Get<PictureBox>(main, "pictBack"));
+            Assert.True(main.IsDisposed);
+            Assert.True(start.Visible);
+        }
+
+        [Fact]
+        public void OptionsSaveTheDifficultyWhichSetsTheSpeedAndIsReadAtTheNextStart()
+        {
+            frmStart start = Game.Start();
+            Game.Get<MenuItem>(start, "mnuOpt").PerformClick();
+            frmOptions options = Game.Open<frmOptions>();
+            Assert.Equal("medium", Game.Get<ComboBox>(options, "cmbDiff").Text);
+            Game.Get<ComboBox>(options, "cmbDiff").SelectedItem = "hard";
+            Game.Click(Game.Get<PictureBox>(options, "pictOK"));
+            Assert.False(options.Visible);
+            Assert.Equal(6d, start.myScrollingVelocity);
+            Assert.Contains(">hard<", File.ReadAllText(Path.Combine(Game.Folder, "settings.xml")));
+            start.Dispose();
+
+            frmStart again = Game.Start(keepFiles: true);
+            Assert.Equal(6d, again.myScrollingVelocity);
+            frmMain main = Play.StartLevel(again);
+            Assert.Equal((int)(6 * again.RatioX + 0.5), Game.Get<int>(main, "Velocity"));
+            Assert.Equal("Difficulty: hard", Game.Get<Label>(main, "lblLoadingDiff").Text);
+        }
+
+        [Fact]
+        public void DifficultyNamesInSettingsMapToSpeedsAndAnUnknownOneKeepsTheDefault()
+        {
+            foreach (var c in new[] { Tuple.Create("easy", 2d), Tuple.Create("expert", 8d), Tuple.Create("silly", 3d) })
+            {
+                File.WriteAllText(Path.Combine(Game.Folder, "settings.xml"),
+                    "<Options><option1 name=\"difficulty\">" + c.Item1 + "</option1><option2 name=\"calx\">1.5</option2></Options>");
+                using (frmStart start = Game.Start(keepFiles: true))
+                {
+                    Assert.Equal(c.Item2, start.myScrollingVelocity);
+                    Assert.Equal(1.5, start.CalX);
+                }
+            }
+        }
+
+        [Fact]
+        public void CalibrateSavesTheReadingAtRest()
+        {
+            frmStart start = Game.Start();
+            Rectangle s = Screen.PrimaryScreen.Bounds;
+            Cursor.Position = new Point(s.Width * 3 / 4, s.Height / 2);
+            Game.Get<MenuItem>(start, "mnuCal").PerformClick();
+            frmCalibrate cal = Game.Open<frmCalibrate>();
+            Game.Click(Game.Get<Button>(cal, "btnCalibrate"));
+            Assert.True(Game.WaitFor(() => cal.IsDisposed, 8000));
+            Assert.InRange(start.CalX, 4.8, 5.0);
+            Assert.Equal(0, start.CalY, 1);
+            start.Dispose();
+            using (frmStart again = Game.Start(keepFiles: true))
+                Assert.InRange(again.CalX, 4.8, 5.0);
+        }
+    }
+}
