@@ -186,7 +186,7 @@ namespace GInvaders
         /// </summary>
         public bool CheckForHelperCollide(HelperSprite helper, frmMain frmMother)
         {
-            if (helper.State == HelperSpriteStates.ready)
+            if (helper.State == ShipSpriteStates.ready)
             {
                 foreach (AlienSprite sprite in Sprites)
                 {
@@ -196,7 +196,7 @@ namespace GInvaders
                     }
                     if (sprite.State == AlienSpriteStates.visible && helper.SpriteRectangle.IntersectsWith(sprite.SpriteRectangle))
                     {
-                        if (helper.State == HelperSpriteStates.ready)
+                        if (helper.State == ShipSpriteStates.ready)
                         {
                             if (sprite.Shots >= 0)
                             {

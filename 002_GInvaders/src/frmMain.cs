@@ -6,7 +6,7 @@ using System.IO;
 using System.Reflection;
 using System.Runtime.InteropServices;
 using System.Windows.Forms;
-using GInvaders.Sensors;
+using Sensors;
 
 namespace GInvaders
 {
@@ -247,7 +247,7 @@ namespace GInvaders
 		/// </summary>
 		void initPlayField()
 		{
-			if (Settings.BackgroundImageName.Length == 0) 
+			if (Settings.BackgroundImageFilename.Length == 0) 
 			{
 
 				playField = new PlainPlayField(Settings.BackgroundColor);
@@ -255,7 +255,7 @@ namespace GInvaders
 			else
 			{
 
-				Bitmap backImage = getBitmapResource(Settings.BackgroundImageName);
+				Bitmap backImage = getBitmapResource(Settings.BackgroundImageFilename);
 				playField = new ImagePlayField(backImage);
 			}
 			using (Graphics g = Graphics.FromImage(backBuffer))
@@ -720,7 +720,7 @@ namespace GInvaders
 			//Cross check our bombs
 			for (int i=0; i<40; i++) 	
 			{
-				if (bombs[i] != null && bombs[i].State == MissileSpriteStates.loaded) 
+				if (bombs[i] != null && bombs[i].State == BombSpriteStates.loaded) 
 				{
 					PlayerSprites.Remove(bombs[i]);
 					bombs[i]=null;
@@ -985,7 +985,7 @@ namespace GInvaders
 		{
 			for (int i = 0; i < 40; i++) 
 			{
-				if (bombs[i] == null || bombs[i].State == MissileSpriteStates.loaded)
+				if (bombs[i] == null || bombs[i].State == BombSpriteStates.loaded)
 					return i;
 			}
 			return 0;

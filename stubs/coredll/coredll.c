@@ -1,7 +1,7 @@
 /*
  * Stand-in for Windows CE's coredll.dll, built as libcoredll.so and copied beside each game's exe.
- * Only the functions that the games import and call: there is no power manager or idle timer on
- * this machine, and the screen is a desktop's at 96 dots per inch.
+ * Only the functions that the games import and call: there is no power manager, idle timer or GDI
+ * renderer on this machine, and the screen is a desktop's at 96 dots per inch.
  */
 #include <stdint.h>
 
@@ -27,4 +27,14 @@ int GetDeviceCaps(void *hdc, int index)
     if (index == LOGPIXELSX || index == LOGPIXELSY)
         return 96;
     return 0;
+}
+
+/* Blends one display context into another. There is no GDI renderer behind the contexts here,
+ * so the stand-in does nothing and reports success: the picture stays as it is. */
+int AlphaBlend(void *hdc_dest, int x_dest, int y_dest, int cx_dest, int cy_dest,
+               void *hdc_src, int x_src, int y_src, int cx_src, int cy_src, uint32_t blend_function)
+{
+    (void)hdc_dest; (void)x_dest; (void)y_dest; (void)cx_dest; (void)cy_dest;
+    (void)hdc_src; (void)x_src; (void)y_src; (void)cx_src; (void)cy_src; (void)blend_function;
+    return 1;
 }
