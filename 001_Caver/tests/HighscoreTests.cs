@@ -3,13 +3,14 @@ using System.IO;
 using System.Linq;
 using System.Windows.Forms;
 using System.Xml;
+using Games.Tests;
 using Xunit;
 
 namespace Caver.Tests
 {
     public class HighscoreTests : IDisposable
     {
-        public void Dispose() { Play.CloseAll(); }
+        public void Dispose() { Forms.CloseAll(); }
 
         private static string HighscoreFile { get { return Path.Combine(Game.Folder, "highscore.xml"); } }
 
@@ -24,8 +25,8 @@ namespace Caver.Tests
         /// <summary>Plays Tunnel until the ball hits the wall.</summary>
         private static frmHighscore Round(frmStart start)
         {
-            while (Game.Get<Label>(start, "lblTitle").Text != "Tunnel")
-                Game.MouseDown(Game.Get<PictureBox>(start, "pictRight"));
+            while (Forms.Get<Label>(start, "lblTitle").Text != "Tunnel")
+                Forms.MouseDown(Forms.Get<PictureBox>(start, "pictRight"));
             return Play.CrashIntoTheWall(Play.StartLevel(start));
         }
 
@@ -34,24 +35,24 @@ namespace Caver.Tests
         {
             frmStart start = Game.Start();
             frmHighscore high = Round(start);
-            Assert.True(Game.Get<Panel>(high, "pnlName").Visible);
-            Game.Get<TextBox>(high, "txtName").Text = "";
-            Assert.Contains("Please enter a name!", Game.MessageOf(() => Game.Click(Game.Get<PictureBox>(high, "pictProceed"))));
-            Assert.True(Game.Get<Panel>(high, "pnlName").Visible);
+            Assert.True(Forms.Get<Panel>(high, "pnlName").Visible);
+            Forms.Get<TextBox>(high, "txtName").Text = "";
+            Assert.Contains("Please enter a name!", Forms.MessageOf(() => Forms.Click(Forms.Get<PictureBox>(high, "pictProceed"))));
+            Assert.True(Forms.Get<Panel>(high, "pnlName").Visible);
 
-            Game.Get<TextBox>(high, "txtName").Text = "Ann";
-            Game.Click(Game.Get<PictureBox>(high, "pictProceed"));
-            Assert.True(Game.Get<Panel>(high, "pnlList").Visible);
-            Assert.Equal("Ann", Game.Get<Label>(high, "lbl1").Text);
+            Forms.Get<TextBox>(high, "txtName").Text = "Ann";
+            Forms.Click(Forms.Get<PictureBox>(high, "pictProceed"));
+            Assert.True(Forms.Get<Panel>(high, "pnlList").Visible);
+            Assert.Equal("Ann", Forms.Get<Label>(high, "lbl1").Text);
             XmlDocument doc = new XmlDocument();
             doc.Load(HighscoreFile);
             XmlNode row = doc.SelectSingleNode("//platz[@name='Ann']");
             Assert.Equal(Convert.ToString(high.iHighscore), row.Attributes["punkte"].Value);
             Assert.Equal("Tunnel", row.Attributes["level"].Value);
 
-            Game.Click(Game.Get<PictureBox>(high, "pictBack"));
+            Forms.Click(Forms.Get<PictureBox>(high, "pictBack"));
             Assert.True(start.Visible);
-            Assert.Contains("Highscore: " + high.iHighscore + " (Medium)", Game.Get<Label>(start, "lblPreview").Text);
+            Assert.Contains("Highscore: " + high.iHighscore + " (Medium)", Forms.Get<Label>(start, "lblPreview").Text);
         }
 
         [Fact]
@@ -60,10 +61,10 @@ namespace Caver.Tests
             WriteTable(100000, 90000, 80000, 70000, 60000, 50000, 40000, 30000, 20000, 10000);
             frmStart start = Game.Start(keepFiles: true);
             frmHighscore high = Round(start);
-            Assert.True(Game.Get<Panel>(high, "pnlList").Visible);
-            Assert.Equal("P10", Game.Get<Label>(high, "lbl10").Text);
-            Game.Click(Game.Get<PictureBox>(high, "pictRestart"));
-            frmMain again = Game.Open<frmMain>();
+            Assert.True(Forms.Get<Panel>(high, "pnlList").Visible);
+            Assert.Equal("P10", Forms.Get<Label>(high, "lbl10").Text);
+            Forms.Click(Forms.Get<PictureBox>(high, "pictRestart"));
+            frmMain again = Forms.Open<frmMain>();
             Assert.NotNull(again);
             Assert.Equal("Tunnel", again.sLevel);
         }
@@ -74,9 +75,9 @@ namespace Caver.Tests
             WriteTable(900000, 800000, 1, 0);
             frmStart start = Game.Start(keepFiles: true);
             frmHighscore high = Round(start);
-            Game.Get<TextBox>(high, "txtName").Text = "Ann";
-            Game.Click(Game.Get<PictureBox>(high, "pictProceed"));
-            string[] names = Enumerable.Range(1, 5).Select(i => Game.Get<Label>(high, "lbl" + i).Text).ToArray();
+            Forms.Get<TextBox>(high, "txtName").Text = "Ann";
+            Forms.Click(Forms.Get<PictureBox>(high, "pictProceed"));
+            string[] names = Enumerable.Range(1, 5).Select(i => Forms.Get<Label>(high, "lbl" + i).Text).ToArray();
             Assert.Equal(new[] { "P1", "P2", "Ann", "P3", "P4" }, names);
             XmlDocument doc = new XmlDocument();
             doc.Load(HighscoreFile);

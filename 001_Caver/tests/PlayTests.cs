@@ -2,13 +2,14 @@ using System;
 using System.Drawing;
 using System.IO;
 using System.Windows.Forms;
+using Games.Tests;
 using Xunit;
 
 namespace Caver.Tests
 {
     public class PlayTests : IDisposable
     {
-        public void Dispose() { Play.CloseAll(); }
+        public void Dispose() { Forms.CloseAll(); }
 
         [Fact]
         public void StartScrollsTheLevelAtTheDifficultysSpeedAndTheDistanceGrows()
@@ -16,9 +17,9 @@ namespace Caver.Tests
             frmStart start = Game.Start();
             frmMain main = Play.StartLevel(start);
             Assert.False(start.Visible);
-            Assert.Equal((int)(4 * start.RatioX + 0.5), Game.Get<int>(main, "Velocity"));
-            int cx = Game.Get<int>(main, "cx");
-            Assert.True(Game.WaitFor(() => Game.Get<int>(main, "cx") < cx - 10));
+            Assert.Equal((int)(4 * start.RatioX + 0.5), Forms.Get<int>(main, "Velocity"));
+            int cx = Forms.Get<int>(main, "cx");
+            Assert.True(Forms.WaitFor(() => Forms.Get<int>(main, "cx") < cx - 10));
         }
 
         [Fact]
@@ -30,13 +31,13 @@ namespace Caver.Tests
             frmMain main = Play.StartLevel(start);
             // The pointer a quarter screen down is a tilt of 4.9 m/s^2: the calibration cancels it.
             Cursor.Position = new Point(s.Width / 2, s.Height * 3 / 4);
-            object ball = Game.Get<object>(main, "myBall");
+            object ball = Forms.Get<object>(main, "myBall");
             double y0 = PositionY(ball);
-            Game.WaitFor(() => false, 1000);
-            Assert.InRange(PositionY(Game.Get<object>(main, "myBall")), y0 - 1, y0 + 1);
+            Forms.WaitFor(() => false, 1000);
+            Assert.InRange(PositionY(Forms.Get<object>(main, "myBall")), y0 - 1, y0 + 1);
             // Tilted further down, the ball rolls down.
             Cursor.Position = new Point(s.Width / 2, s.Height - 1);
-            Assert.True(Game.WaitFor(() => PositionY(Game.Get<object>(main, "myBall")) > y0 + 20));
+            Assert.True(Forms.WaitFor(() => PositionY(Forms.Get<object>(main, "myBall")) > y0 + 20));
         }
 
         private static double PositionY(object ball)
@@ -50,23 +51,23 @@ namespace Caver.Tests
         {
             frmStart start = Game.Start();
             frmMain main = Play.StartLevel(start);
-            Game.Get<Timer>(main, "tmrMove").Enabled = false;
-            Rectangle area = Game.Get<Rectangle>(main, "FullArea");
-            Bitmap map1 = Game.Get<Bitmap[]>(main, "bImages")[1];
+            Forms.Get<Timer>(main, "tmrMove").Enabled = false;
+            Rectangle area = Forms.Get<Rectangle>(main, "FullArea");
+            Bitmap map1 = Forms.Get<Bitmap[]>(main, "bImages")[1];
             double fx = (double)map1.Width / area.Width, fy = (double)map1.Height / area.Height;
             // The level scrolled by one map, so the screen shows Tunnel's 002.png: red at
             // (100-180, 200-300), green at (300-380, 340-440), white corridor 200-440.
-            Game.Set(main, "cx", -(int)Math.Ceiling(map1.Width / fx));
+            Forms.Set(main, "cx", -(int)Math.Ceiling(map1.Width / fx));
             Func<int, int, object[]> at = (px, py) => new object[] { (int)((px + 8) / fx), (int)(py / fy) };
             Func<int, int, bool> crash = (px, py) => (bool)main.GetType().GetMethod("CheckCrash", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(main, at(px, py));
 
             Assert.False(crash(240, 400));
-            Assert.False(Game.Get<bool>(main, "Slo") || Game.Get<bool>(main, "Acc"));
+            Assert.False(Forms.Get<bool>(main, "Slo") || Forms.Get<bool>(main, "Acc"));
             Assert.False(crash(140, 250));
-            Assert.True(Game.Get<bool>(main, "Slo"));
+            Assert.True(Forms.Get<bool>(main, "Slo"));
             Assert.False(crash(340, 400));
-            Assert.True(Game.Get<bool>(main, "Acc"));
-            Assert.False(Game.Get<bool>(main, "Slo"));
+            Assert.True(Forms.Get<bool>(main, "Acc"));
+            Assert.False(Forms.Get<bool>(main, "Slo"));
             Assert.True(crash(240, 100));
         }
 
@@ -76,13 +77,13 @@ namespace Caver.Tests
             frmStart start = Game.Start();
             frmMain main = Play.StartLevel(start);
             frmHighscore high = Play.CrashIntoTheWall(main);
-            Assert.False(Game.Get<Timer>(main, "tmrMove").Enabled);
-            Assert.Same(Images.imgNone, Game.Get<PictureBox>(main, "pictBack").Image);
-            Assert.Same(Images.imgNone, Game.Get<PictureBox>(main, "pictPause").Image);
-            long score = Game.Get<long>(main, "HighScore");
+            Assert.False(Forms.Get<Timer>(main, "tmrMove").Enabled);
+            Assert.Same(Images.imgNone, Forms.Get<PictureBox>(main, "pictBack").Image);
+            Assert.Same(Images.imgNone, Forms.Get<PictureBox>(main, "pictPause").Image);
+            long score = Forms.Get<long>(main, "HighScore");
             Assert.True(score > 0);
             Assert.Equal(score, high.iHighscore);
-            Assert.Equal(Convert.ToString(score), Game.Get<Label>(high, "lblScore").Text);
+            Assert.Equal(Convert.ToString(score), Forms.Get<Label>(high, "lblScore").Text);
         }
 
         [Fact]
@@ -90,16 +91,16 @@ namespace Caver.Tests
         {
             frmStart start = Game.Start();
             frmMain main = Play.StartLevel(start);
-            PictureBox pause = Game.Get<PictureBox>(main, "pictPause");
-            Game.Click(pause);
+            PictureBox pause = Forms.Get<PictureBox>(main, "pictPause");
+            Forms.Click(pause);
             Assert.Same(Images.imgResume, pause.Image);
-            int cx = Game.Get<int>(main, "cx");
-            Game.WaitFor(() => false, 300);
-            Assert.Equal(cx, Game.Get<int>(main, "cx"));
-            Game.Click(pause);
+            int cx = Forms.Get<int>(main, "cx");
+            Forms.WaitFor(() => false, 300);
+            Assert.Equal(cx, Forms.Get<int>(main, "cx"));
+            Forms.Click(pause);
             Assert.Same(Images.imgPause, pause.Image);
-            Assert.True(Game.WaitFor(() => Game.Get<int>(main, "cx") < cx));
-            Game.Click(Game.Get<PictureBox>(main, "pictBack"));
+            Assert.True(Forms.WaitFor(() => Forms.Get<int>(main, "cx") < cx));
+            Forms.Click(Forms.Get<PictureBox>(main, "pictBack"));
             Assert.True(main.IsDisposed);
             Assert.True(start.Visible);
         }
@@ -108,11 +109,11 @@ namespace Caver.Tests
         public void OptionsSaveTheDifficultyWhichSetsTheSpeedAndIsReadAtTheNextStart()
         {
             frmStart start = Game.Start();
-            Game.Get<MenuItem>(start, "mnuOpt").PerformClick();
-            frmOptions options = Game.Open<frmOptions>();
-            Assert.Equal("medium", Game.Get<ComboBox>(options, "cmbDiff").Text);
-            Game.Get<ComboBox>(options, "cmbDiff").SelectedItem = "hard";
-            Game.Click(Game.Get<PictureBox>(options, "pictOK"));
+            Forms.Get<MenuItem>(start, "mnuOpt").PerformClick();
+            frmOptions options = Forms.Open<frmOptions>();
+            Assert.Equal("medium", Forms.Get<ComboBox>(options, "cmbDiff").Text);
+            Forms.Get<ComboBox>(options, "cmbDiff").SelectedItem = "hard";
+            Forms.Click(Forms.Get<PictureBox>(options, "pictOK"));
             Assert.False(options.Visible);
             Assert.Equal(6d, start.myScrollingVelocity);
             Assert.Contains(">hard<", File.ReadAllText(Path.Combine(Game.Folder, "settings.xml")));
@@ -121,8 +122,8 @@ namespace Caver.Tests
             frmStart again = Game.Start(keepFiles: true);
             Assert.Equal(6d, again.myScrollingVelocity);
             frmMain main = Play.StartLevel(again);
-            Assert.Equal((int)(6 * again.RatioX + 0.5), Game.Get<int>(main, "Velocity"));
-            Assert.Equal("Difficulty: hard", Game.Get<Label>(main, "lblLoadingDiff").Text);
+            Assert.Equal((int)(6 * again.RatioX + 0.5), Forms.Get<int>(main, "Velocity"));
+            Assert.Equal("Difficulty: hard", Forms.Get<Label>(main, "lblLoadingDiff").Text);
         }
 
         [Fact]
@@ -146,10 +147,10 @@ namespace Caver.Tests
             frmStart start = Game.Start();
             Rectangle s = Screen.PrimaryScreen.Bounds;
             Cursor.Position = new Point(s.Width * 3 / 4, s.Height / 2);
-            Game.Get<MenuItem>(start, "mnuCal").PerformClick();
-            frmCalibrate cal = Game.Open<frmCalibrate>();
-            Game.Click(Game.Get<Button>(cal, "btnCalibrate"));
-            Assert.True(Game.WaitFor(() => cal.IsDisposed, 8000));
+            Forms.Get<MenuItem>(start, "mnuCal").PerformClick();
+            frmCalibrate cal = Forms.Open<frmCalibrate>();
+            Forms.Click(Forms.Get<Button>(cal, "btnCalibrate"));
+            Assert.True(Forms.WaitFor(() => cal.IsDisposed, 8000));
             Assert.InRange(start.CalX, 4.8, 5.0);
             Assert.Equal(0, start.CalY, 1);
             start.Dispose();

@@ -2,6 +2,7 @@ using System;
 using System.Net;
 using System.Net.Sockets;
 using System.Windows.Forms;
+using Games.Tests;
 using Xunit;
 
 namespace Caver.Tests
@@ -20,25 +21,25 @@ namespace Caver.Tests
         public void Dispose()
         {
             server.Stop();
-            Play.CloseAll();
+            Forms.CloseAll();
         }
 
         /// <summary>Plays a round, enters a name and opens the credentials panel.</summary>
         private static frmHighscore ToCredentials()
         {
             frmHighscore high = Play.CrashIntoTheWall(Play.StartLevel(Game.Start()));
-            Game.Get<TextBox>(high, "txtName").Text = "Ann";
-            Game.Click(Game.Get<PictureBox>(high, "pictSubmit"));
-            Assert.True(Game.Get<Panel>(high, "pnlSubmit").Visible);
+            Forms.Get<TextBox>(high, "txtName").Text = "Ann";
+            Forms.Click(Forms.Get<PictureBox>(high, "pictSubmit"));
+            Assert.True(Forms.Get<Panel>(high, "pnlSubmit").Visible);
             return high;
         }
 
         private static void Send(frmHighscore high, string user, string pass)
         {
-            Game.Get<TextBox>(high, "txtUsername").Text = user;
-            Game.Get<TextBox>(high, "txtPassword").Text = pass;
-            Game.Click(Game.Get<PictureBox>(high, "pictSubmit2"));
-            Assert.True(Game.WaitFor(() => !Game.Get<Label>(high, "lblStatus").Text.StartsWith("Status:")));
+            Forms.Get<TextBox>(high, "txtUsername").Text = user;
+            Forms.Get<TextBox>(high, "txtPassword").Text = pass;
+            Forms.Click(Forms.Get<PictureBox>(high, "pictSubmit2"));
+            Assert.True(Forms.WaitFor(() => !Forms.Get<Label>(high, "lblStatus").Text.StartsWith("Status:")));
         }
 
         [Fact]
@@ -46,12 +47,12 @@ namespace Caver.Tests
         {
             frmHighscore high = ToCredentials();
             Send(high, "bob", "secret");
-            Assert.Equal("Data submitted", Game.Get<Label>(high, "lblStatus").Text);
+            Assert.Equal("Data submitted", Forms.Get<Label>(high, "lblStatus").Text);
             Assert.Equal(new[] { "bob\tTunnel\tMedium\t" + high.iHighscore }, server.Scores.ToArray());
-            Assert.Contains("recorded " + high.iHighscore + " points for bob", Game.Get<TextBox>(high, "txtResponse").Text);
-            Game.Click(Game.Get<PictureBox>(high, "pictProceed2"));
-            Assert.True(Game.Get<Panel>(high, "pnlList").Visible);
-            Assert.Equal("Ann", Game.Get<Label>(high, "lbl1").Text);
+            Assert.Contains("recorded " + high.iHighscore + " points for bob", Forms.Get<TextBox>(high, "txtResponse").Text);
+            Forms.Click(Forms.Get<PictureBox>(high, "pictProceed2"));
+            Assert.True(Forms.Get<Panel>(high, "pnlList").Visible);
+            Assert.Equal("Ann", Forms.Get<Label>(high, "lbl1").Text);
         }
 
         [Fact]
@@ -59,21 +60,21 @@ namespace Caver.Tests
         {
             frmHighscore high = ToCredentials();
             server.Stop();
-            string box = Game.MessageOf(() => Send(high, "bob", "secret"));
+            string box = Forms.MessageOf(() => Send(high, "bob", "secret"));
             Assert.Contains("Couldn't connect to server! Are you online?", box);
-            Assert.Equal("An error occured! Try again?", Game.Get<Label>(high, "lblStatus").Text);
-            Game.Click(Game.Get<PictureBox>(high, "pictProceed2"));
-            Assert.True(Game.Get<Panel>(high, "pnlSubmit").Visible);
+            Assert.Equal("An error occured! Try again?", Forms.Get<Label>(high, "lblStatus").Text);
+            Forms.Click(Forms.Get<PictureBox>(high, "pictProceed2"));
+            Assert.True(Forms.Get<Panel>(high, "pnlSubmit").Visible);
         }
 
         [Fact]
         public void AnEmptyUserNameOrPasswordIsRefused()
         {
             frmHighscore high = ToCredentials();
-            Game.Get<TextBox>(high, "txtUsername").Text = "bob";
-            Game.Get<TextBox>(high, "txtPassword").Text = "";
-            Assert.Contains("Please enter your registration data!", Game.MessageOf(() => Game.Click(Game.Get<PictureBox>(high, "pictSubmit2"))));
-            Assert.True(Game.Get<Panel>(high, "pnlSubmit").Visible);
+            Forms.Get<TextBox>(high, "txtUsername").Text = "bob";
+            Forms.Get<TextBox>(high, "txtPassword").Text = "";
+            Assert.Contains("Please enter your registration data!", Forms.MessageOf(() => Forms.Click(Forms.Get<PictureBox>(high, "pictSubmit2"))));
+            Assert.True(Forms.Get<Panel>(high, "pnlSubmit").Visible);
             Assert.Empty(server.Scores);
         }
     }

@@ -147,7 +147,7 @@ namespace GInvaders
 		{
 			get
 			{
-				return System.IO.Path.GetDirectoryName(Assembly.GetCallingAssembly().GetName().CodeBase);
+				return System.IO.Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
 			}
 		}
 		#endregion
@@ -291,7 +291,7 @@ namespace GInvaders
             xRoot.AppendChild(xSettings.CreateElement("option6")).InnerText = _sSetting;
             xRoot.SelectSingleNode("option6").Attributes.Append(xSettings.CreateAttribute("name")).InnerText = "firemode";
             
-            xSettings.Save(StartupPath + "\\settings.xml");
+            xSettings.Save(StartupPath + "/settings.xml");
         }
 
         private void mnuCancel_Click(object sender, EventArgs e)

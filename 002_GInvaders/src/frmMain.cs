@@ -13,19 +13,22 @@ namespace GInvaders
 	public partial class frmMain : Form
 	{
 		/// <summary>
-		/// Directory of the calling assembly's CodeBase; the save file is written here.
+		/// Folder of the calling assembly's file; the save file is written here.
 		/// </summary>
 		public static string StartupPath
 		{
 			get
 			{
-				return System.IO.Path.GetDirectoryName(Assembly.GetCallingAssembly().GetName().CodeBase);
+				return System.IO.Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
 			}
 		}
 
 		public frmMain()
 		{
 			InitializeComponent();
+			// On the phone the maximized form fills the screen as it is made, and MyMother lays the
+			// game out from that size. A desktop window system resizes it only once it is shown.
+			this.ClientSize = Screen.PrimaryScreen.WorkingArea.Size;
 
 			// The nav sensor is created only in HTC fire mode.
 			if (Settings.FireMode == (int)FireModes.HTC)
@@ -1420,7 +1423,9 @@ namespace GInvaders
 				}
 				if (Variables.GalaxyFreedi<=-30)
 				{
+					// Leaving may close this form and dispose the back buffer, so nothing more is drawn.
 					LeaveGalaxy();
+					return;
 				}
 			}
 			if (backBuffer != null) 
@@ -2050,9 +2055,9 @@ namespace GInvaders
 				sData+=Convert.ToString(Settings.MaxShots)+";";
 				sData+=Convert.ToString(Settings.AlienShield)+";";
 				// Each save overwrites savegame.dat in the program directory.
-				TextWriter tw = new StreamWriter(StartupPath+"\\savegame.dat");
+				TextWriter tw = new StreamWriter(StartupPath+"/savegame.dat");
 				// write a line of text to the file
-				sData=Crypto.encrypt3des(sData, "SAVEGAME_KEY_PLACEHOLDER");
+				sData=Crypto.encrypt3des(sData, Settings.SaveKeySeed);
 				tw.WriteLine(sData);
 				// close the stream
 				tw.Close();

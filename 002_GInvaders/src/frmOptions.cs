@@ -210,7 +210,7 @@ namespace GInvaders
 		{
 			get
 			{
-				return Path.GetDirectoryName(Assembly.GetCallingAssembly().GetName().CodeBase);
+				return Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
 			}
 		}
 #endregion
@@ -348,7 +348,7 @@ namespace GInvaders
 			xNode.SelectSingleNode("option6").Attributes.Append(xDoc.CreateAttribute("name")).InnerText = "firemode";
 
 			// A failed save throws after Settings has already been updated.
-			xDoc.Save(StartupPath + "\\settings.xml");
+			xDoc.Save(StartupPath + "/settings.xml");
 		}
 
 		private void trkSensitivity_ValueChanged(object sender, System.EventArgs e)

@@ -33,7 +33,7 @@ namespace GInvaders
         {
             get
             {
-                return System.IO.Path.GetDirectoryName(Assembly.GetCallingAssembly().GetName().CodeBase);
+                return System.IO.Path.GetDirectoryName(Assembly.GetCallingAssembly().Location);
             }
         }
         #endregion
@@ -127,10 +127,10 @@ namespace GInvaders
         {
             string tmpDifficulty = "medium";
             //read options from xml
-            if (File.Exists(StartupPath + "\\settings.xml"))
+            if (File.Exists(StartupPath + "/settings.xml"))
             {
                 XmlDocument doc = new XmlDocument();
-                doc.Load(StartupPath + "\\settings.xml");
+                doc.Load(StartupPath + "/settings.xml");
                 XmlElement root = doc.DocumentElement;
                 foreach (XmlNode item in root.ChildNodes)
                 {
@@ -196,13 +196,13 @@ namespace GInvaders
         private int LoadGame()
         {
             //read file
-            if (!File.Exists(StartupPath + "\\savegame.dat"))
+            if (!File.Exists(StartupPath + "/savegame.dat"))
             return -1; //no save game exists
             TextReader reader;
-			reader = new StreamReader(StartupPath + "\\savegame.dat");
+			reader = new StreamReader(StartupPath + "/savegame.dat");
 			string dataFile = reader.ReadToEnd();
 			reader.Close();
-            dataFile = Crypto.decrypt3des(dataFile,"");
+            dataFile = Crypto.decrypt3des(dataFile, Settings.SaveKeySeed);
 			if(dataFile.Length < 8 || dataFile.Substring(0,8) != "SaveGame")
 				return -2; //invalid save
 
@@ -334,6 +334,13 @@ namespace GInvaders
 			System.Diagnostics.ProcessStartInfo psi = new System.Diagnostics.ProcessStartInfo();
             psi.UseShellExecute = true;
             psi.FileName = "http://www.spacegames.example/?s=donations";
+            // Mono's shell execute finds no opener for a page; the desktop's own opener is asked.
+            if (Environment.OSVersion.Platform == PlatformID.Unix)
+            {
+                psi.UseShellExecute = false;
+                psi.Arguments = psi.FileName;
+                psi.FileName = "xdg-open";
+            }
             System.Diagnostics.Process.Start(psi);	
         }
         #endregion
