@@ -25,6 +25,22 @@ namespace GInvaders.Tests
         }
 
         [Fact]
+        public void PlaySubtractsTheCalibration()
+        {
+            frmStart start = Game.Start();
+            start.CalX = 4.9;
+            frmMain main = Game.NewGame(start);
+            ShipSprite ship = Game.Ship(main);
+            // The pointer a quarter screen right is a tilt of 4.9 m/s^2, which the calibration cancels.
+            Rectangle s = Screen.PrimaryScreen.Bounds;
+            Cursor.Position = new Point(s.Width * 3 / 4, s.Height / 2);
+            Forms.WaitFor(() => false, 300);
+            double x = ship.XUpdateValue;
+            Forms.WaitFor(() => false, 1000);
+            Assert.InRange(ship.XUpdateValue, x - 2, x + 2);
+        }
+
+        [Fact]
         public void TheDPadFiresWithUpAndAHeldDownFiresABomb()
         {
             frmMain main = Game.NewGame(Game.Start());
