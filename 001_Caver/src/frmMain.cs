@@ -296,7 +296,7 @@ namespace Caver
                 {
                     if (StartImage != null)
                     {
-                        this.myBackBufferGraphics.DrawImage(StartImage, new Rectangle((int)((double)cx - 200.0 * StartMother.FRatioX + 0.5), 0, (int)((double)StartImage.Width * StartMother.RatioX + 0.5), this.FullArea.Height), new Rectangle(0, 0, StartImage.Width, StartImage.Height), GraphicsUnit.Pixel);
+                        this.myBackBufferGraphics.DrawImage(StartImage, new Rectangle((int)((double)cx - 200.0 * StartMother.FRatioX + 0.5), 0, (int)((double)StartImage.Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
 
@@ -316,7 +316,7 @@ namespace Caver
                         // This slot jumps two images ahead, past the one the other slot already
                         // holds.
                         CurImage1 = NextImage(CurImage1);
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + (double)aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height), new Rectangle(0, 0, aImages[CurImage1].Width, aImages[CurImage1].Height), GraphicsUnit.Pixel);
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + (double)aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                         iFront = 2;
                     }
                 }
@@ -328,7 +328,7 @@ namespace Caver
                         cons += (int)((double)bImages[CurImage2].Width * StartMother.RatioX + 0.5);
 
                         CurImage2 = NextImage(CurImage2);
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + (double)aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height), new Rectangle(0, 0, aImages[CurImage2].Width, aImages[CurImage2].Height), GraphicsUnit.Pixel);
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + (double)aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                         iFront = 1;
                     }
                 }
@@ -338,18 +338,18 @@ namespace Caver
                 // of the play area.
                 if (iFront == 1)
                 {
-                    this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + cons), 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height), new Rectangle(0, 0, aImages[CurImage1].Width, aImages[CurImage1].Height), GraphicsUnit.Pixel);
+                    this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + cons), 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     if ((int)((double)cx + cons + ((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
                     {
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + (double)aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height), new Rectangle(0, 0, aImages[CurImage2].Width, aImages[CurImage2].Height), GraphicsUnit.Pixel);
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + (double)aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
                 else if (iFront == 2)
                 {
-                    this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + cons), 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height), new Rectangle(0, 0, aImages[CurImage2].Width, aImages[CurImage2].Height), GraphicsUnit.Pixel);
+                    this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + cons), 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     if ((int)((double)cx + cons + ((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
                     {
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + (double)aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height), new Rectangle(0, 0, aImages[CurImage1].Width, aImages[CurImage1].Height), GraphicsUnit.Pixel);
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + (double)aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
 

@@ -84,6 +84,18 @@ namespace Caver.Tests
             Assert.True(score > 0);
             Assert.Equal(score, high.iHighscore);
             Assert.Equal(Convert.ToString(score), Forms.Get<Label>(high, "lblScore").Text);
+
+            // The Game Over frame draws the cave where the collision map has its walls: down the
+            // right edge, a row is drawn dark (black, or grey where a scaled edge blends) where,
+            // and only where, the ball would crash there.
+            Bitmap drawn = Forms.Get<Bitmap>(main, "myBackBuffer");
+            Rectangle area = Forms.Get<Rectangle>(main, "FullArea");
+            var checkCrash = main.GetType().GetMethod("CheckCrash", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic);
+            int x = area.Width - 10, disagree = 0;
+            for (int y = 0; y < area.Height; y++)
+                if ((bool)checkCrash.Invoke(main, new object[] { x, y }) != (drawn.GetPixel(x, y).R < 128))
+                    disagree++;
+            Assert.InRange(disagree, 0, 2);
         }
 
         [Fact]
