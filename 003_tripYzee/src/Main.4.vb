@@ -464,20 +464,18 @@ Partial Public Class Main
         mnuUndo.Enabled = False
 
         Dim intHold, i, j As Integer
-        ' Visit each player's turn once so every sheet gets populated and drawn, then restore the
-        ' saved turn.
+        ' Visit each player's turn once so every sheet gets populated and drawn, and read whether
+        ' that player is finished while his own sheet is shown; then restore the saved turn.
         intHold = intPlayerTurn
         For i = 1 To intPlayers
             intPlayerTurn = i
             GoToTurn()
+            bolPlayersFin(i) = CheckCompleted(i)
         Next
         intPlayerTurn = intHold
 
         Dim bolGameOver As Boolean
         bolGameOver = True
-        For j = 1 To intPlayers
-            bolPlayersFin(j) = CheckCompleted(j)
-        Next
         For j = 1 To intPlayers
             If Not bolPlayersFin(j) Then
                 bolGameOver = False

@@ -161,6 +161,34 @@ Public Class PlayTests
     End Sub
 
     <Fact>
+    Public Sub AResumedThreePanelGameEndsWhenTheLastPlayerFillsHisSheet()
+        Using frm As Main = TestGame.Open()
+            Sheet.SetOptions(frm, 3, 2)
+            Dim boxes() As TextBox = Sheet.SColumn(frm).Concat(Sheet.DBColumn(frm)).Concat(Sheet.TColumn(frm)).ToArray()
+            ' Player 1 fills his whole sheet; player 2 leaves his last box for after the restart.
+            For k As Integer = 0 To boxes.Length - 1
+                TestGame.RollAs(frm, 6, 6, 6, 5, 5)
+                TestGame.Score(boxes(k))
+                If k < boxes.Length - 1 Then
+                    TestGame.RollAs(frm, 1, 1, 1, 2, 2)
+                    TestGame.Score(boxes(k))
+                End If
+            Next
+            frm.mnuExit.PerformClick()
+            Application.DoEvents()
+        End Using
+        Using frm As Main = TestGame.Open(keepFiles:=True)
+            Assert.Equal(2, TestGame.GetField(frm, "intPlayerTurn"))
+            TestGame.RollAs(frm, 1, 1, 1, 2, 2)
+            TestGame.Score(frm.txtTCH)
+            Assert.True(frm.pnlMsg.Visible)
+            Assert.Equal("Player 1 WINS!!", frm.lblMsgTitle.Text)
+            ' The triple-panel record is the file's second name and score.
+            Assert.Equal("Player 1", IO.File.ReadAllText(IO.Path.Combine(TestGame.Folder, "hsco")).Split(","c)(2))
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub YzeeBonusAddsAHundredAndYzeeWildFillsTheFullHouse()
         Using frm As Main = TestGame.Open()
             TestGame.OnDialog(Of frmGridView)(Sub() frm.mnuOptions.PerformClick(),
