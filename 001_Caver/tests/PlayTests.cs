@@ -40,6 +40,13 @@ namespace Caver.Tests
             Assert.True(Forms.WaitFor(() => PositionY(Forms.Get<object>(main, "myBall")) > y0 + 20));
         }
 
+        /// <summary>frmMain's own collision test at a point of the play area.</summary>
+        private static bool CheckCrash(frmMain main, int x, int y)
+        {
+            var method = typeof(frmMain).GetMethod("CheckCrash", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic);
+            return (bool)method.Invoke(main, new object[] { x, y });
+        }
+
         private static double PositionY(object ball)
         {
             object pos = ball.GetType().GetField("Position").GetValue(ball);
@@ -58,8 +65,7 @@ namespace Caver.Tests
             // The level scrolled by one map, so the screen shows Tunnel's 002.png: red at
             // (100-180, 200-300), green at (300-380, 340-440), white corridor 200-440.
             Forms.Set(main, "cx", -(int)Math.Ceiling(map1.Width / fx));
-            Func<int, int, object[]> at = (px, py) => new object[] { (int)((px + 8) / fx), (int)(py / fy) };
-            Func<int, int, bool> crash = (px, py) => (bool)main.GetType().GetMethod("CheckCrash", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic).Invoke(main, at(px, py));
+            Func<int, int, bool> crash = (px, py) => CheckCrash(main, (int)((px + 8) / fx), (int)(py / fy));
 
             Assert.False(crash(240, 400));
             Assert.False(Forms.Get<bool>(main, "Slo") || Forms.Get<bool>(main, "Acc"));
@@ -90,10 +96,9 @@ namespace Caver.Tests
             // and only where, the ball would crash there.
             Bitmap drawn = Forms.Get<Bitmap>(main, "myBackBuffer");
             Rectangle area = Forms.Get<Rectangle>(main, "FullArea");
-            var checkCrash = main.GetType().GetMethod("CheckCrash", System.Reflection.BindingFlags.Instance | System.Reflection.BindingFlags.NonPublic);
             int x = area.Width - 10, disagree = 0;
             for (int y = 0; y < area.Height; y++)
-                if ((bool)checkCrash.Invoke(main, new object[] { x, y }) != (drawn.GetPixel(x, y).R < 128))
+                if (CheckCrash(main, x, y) != (drawn.GetPixel(x, y).R < 128))
                     disagree++;
             Assert.InRange(disagree, 0, 2);
         }
