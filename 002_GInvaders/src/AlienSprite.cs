@@ -147,7 +147,8 @@ namespace GInvaders {
                         hitChance *= 2;
 
                     }
-                    Random r = new Random();
+                    // The sprites' shared generator, so aliens drawn in the same tick roll apart.
+                    Random r = rand;
 
                     // Fires when 1..400 falls at or under the chance, e.g. shield 2 gives 2 in 400
                     // per frame.

@@ -820,8 +820,7 @@ namespace GInvaders
             moves.ScriptItems.Add(new SpriteScriptStepMove(R(speed, XSecondSpeed * Xf), R(speed, YSecondSpeed * Yf), Di(speed, YFirstWaitTime)));
             moves.ScriptItems.Add(new SpriteScriptStepPause(r.Next(5, 21)));
 
-            // Uses Ri, so the chase length grows with speed, unlike the Di used elsewhere.
-            moves.ScriptItems.Add(new SpriteScriptStepChase(R(speed,2), Ri(speed,20)));
+            moves.ScriptItems.Add(new SpriteScriptStepChase(R(speed,2), Di(speed,20)));
             moves.ScriptItems.Add(new SpriteScriptStepGoto("Restart"));
             moves.ResetWave();
             return moves;

@@ -49,11 +49,11 @@ namespace GInvaders
             byte[] toDecrypt = System.Convert.FromBase64String(input);
 
             MemoryStream stmDecipherText = new MemoryStream(toDecrypt, 0, toDecrypt.Length);
-            ICryptoTransform encryptor = DES.CreateDecryptor();
-            CryptoStream csDecrypt = new CryptoStream(stmDecipherText, encryptor, CryptoStreamMode.Read);
-            StreamReader reader = new StreamReader(csDecrypt);
-
-            return reader.ReadToEnd();
+            using (ICryptoTransform encryptor = DES.CreateDecryptor())
+            using (CryptoStream csDecrypt = new CryptoStream(stmDecipherText, encryptor, CryptoStreamMode.Read))
+            using (StreamReader reader = new StreamReader(csDecrypt))
+                // The zero padding of the last block is not part of the text.
+                return reader.ReadToEnd().TrimEnd('\0');
         }
 
         #region Private Methods

@@ -36,10 +36,10 @@ namespace GInvaders
 				// Activate the HTC Nav Sensor)
 				myNavSensor = new HTCNavSensor(this);
 				myNavSensor.Rotated += new NavSensorMoveHandler(myNavSensor_Rotated);
-
-				// Dispose/Clean up the G-sensor when the main form is disposed  
-				this.Disposed += new EventHandler(frmMain_Disposed);
 			}
+
+			// Dispose/Clean up the sensors when the main form is disposed
+			this.Disposed += new EventHandler(frmMain_Disposed);
 		}
 
 		private enum GameStates {
@@ -228,6 +228,7 @@ namespace GInvaders
 				mySensor.Dispose();
 				mySensor = null;
 			}
+			if (myNavSensor != null) myNavSensor.Dispose();
 		}
 
 		#endregion
@@ -1565,8 +1566,8 @@ namespace GInvaders
 			{
 				using (Graphics g = Graphics.FromImage(backBuffer))
 				{
-					g.FillRectangle(new SolidBrush(Color.Black), SoftBomb);
-					g.FillRectangle(new SolidBrush(Color.Black), SoftFire);
+					g.FillRectangle(Brushes.Black, SoftBomb);
+					g.FillRectangle(Brushes.Black, SoftFire);
 					StringFormat format = new StringFormat();
 					format.Alignment = StringAlignment.Center;
 					format.LineAlignment = StringAlignment.Center;
@@ -1574,6 +1575,7 @@ namespace GInvaders
 					SolidBrush brush = new SolidBrush(Color.WhiteSmoke);
 					g.DrawString("Missile", font, brush, SoftFire, format);
 					g.DrawString("Bomb", font, brush, SoftBomb, format);
+					format.Dispose(); font.Dispose(); brush.Dispose();
 				}
 			}
 			if (backBuffer != null) 
@@ -1596,11 +1598,13 @@ namespace GInvaders
 					format.LineAlignment = StringAlignment.Center;
 					Font font = new Font(FontFamily.GenericSansSerif, 12F, FontStyle.Regular);
 					SolidBrush brush = new SolidBrush(Color.WhiteSmoke);
-					gxBack.DrawString("Pause", new Font(FontFamily.GenericSansSerif, 14F, FontStyle.Bold), new SolidBrush(Color.Red), rectPause, format);
+					Font bold = new Font(FontFamily.GenericSansSerif, 14F, FontStyle.Bold);
+					gxBack.DrawString("Pause", bold, Brushes.Red, rectPause, format);
 					gxBack.DrawString("Resume", font, brush, rectResume, format);
 					gxBack.DrawString("New Game", font, brush, rectNewGame, format);
 					gxBack.DrawString("Save Game", font, brush, rectSave, format);
 					gxBack.DrawString("Exit Game", font, brush, rectExit, format);
+					overlay.Dispose(); gxBack.Dispose(); format.Dispose(); font.Dispose(); bold.Dispose(); brush.Dispose();
 					pauseGame();
 				}
 				e.Graphics.DrawImage(backBuffer, 0, 0);
@@ -1614,7 +1618,7 @@ namespace GInvaders
 		/// </summary>
 		private Graphics DoAlpha(Graphics gxSrc, Graphics gxDest, Rectangle destRect, Rectangle srcRect, int Alpha)
 		{
-			gxSrc.FillRectangle(new SolidBrush(Color.Black), srcRect);
+			gxSrc.FillRectangle(Brushes.Black, srcRect);
 			IntPtr hdcDest = gxDest.GetHdc();
 			IntPtr hdcSrc = gxSrc.GetHdc();
 			BlendFunction blendFunction = new BlendFunction();
@@ -1884,6 +1888,7 @@ namespace GInvaders
 				initGameLevels();
 				this.newGame();
 				this.tmrUpdate.Enabled = true;
+				myLastPaint = Environment.TickCount;
 			} 
 			else 
 			{

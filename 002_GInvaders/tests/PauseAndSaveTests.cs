@@ -56,6 +56,7 @@ namespace GInvaders.Tests
             Forms.Call(main, "activateLevel", Game.Level(main));
             Assert.Contains("Game saved!", Forms.MessageOf(() => Tap(main, "rectSave")));
             Assert.True(File.Exists(Path.Combine(Game.Folder, "savegame.dat")));
+            Assert.Equal("SaveGame;", Crypto.decrypt3des(Crypto.encrypt3des("SaveGame;", Settings.SaveKeySeed), Settings.SaveKeySeed));
             Tap(main, "rectExit");
             Assert.True(main.IsDisposed);
             Assert.True(start.Visible);

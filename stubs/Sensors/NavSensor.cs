@@ -17,9 +17,18 @@ namespace Sensors
 
         private int lastTick = Environment.TickCount;
 
+        private readonly Control control;
+
         public HTCNavSensor(Control control)
         {
+            this.control = control;
             control.MouseWheel += OnMouseWheel;
+        }
+
+        /// <summary>Lets go of the control's wheel.</summary>
+        public void Dispose()
+        {
+            control.MouseWheel -= OnMouseWheel;
         }
 
         private void OnMouseWheel(object sender, MouseEventArgs e)
