@@ -531,6 +531,9 @@ namespace Caver {
                     hashString += sNr + "_" + HashS + "-";
                 }
             }
+            if (img != null) {
+                img.Dispose();
+            }
 
             string PostData = "level:" + this.sLevel + "\r\n";
             PostData += "hash:" + hashString + "\r\n";
@@ -602,6 +605,7 @@ namespace Caver {
                 if (we.Status == WebExceptionStatus.ProtocolError) {
                     strResult += "\r\n\r\nStatus Code: " + ((HttpWebResponse) we.Response).StatusCode;
                     strResult += "\r\n\r\nStatus Description: " + ((HttpWebResponse) we.Response).StatusDescription;
+                    we.Response.Close();
                 }
                 return strResult;
             }

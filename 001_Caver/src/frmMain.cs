@@ -63,7 +63,7 @@ namespace Caver
 
             // Requests full power (D0) for the backlight device, so the screen stays lit while the
             // ball is steered only by tilt.
-            SetPowerRequirement("BKL1:", CEDevicePowerState.D0, 1, IntPtr.Zero, 0);
+            hBacklight = SetPowerRequirement("BKL1:", CEDevicePowerState.D0, 1, IntPtr.Zero, 0);
 
             this.WindowState = FormWindowState.Maximized;
             this.Text = "Caver";
@@ -99,6 +99,8 @@ namespace Caver
 
         [DllImport("coredll.dll", SetLastError = true)]
         private static extern int ReleasePowerRequirement(IntPtr handle);
+
+        private IntPtr hBacklight;
 
         [DllImport("coredll.dll", SetLastError = true)]
         private static extern void SystemIdleTimerReset();
@@ -458,7 +460,7 @@ namespace Caver
                             // The point lies on the front image and is sampled at its offset from
                             // cx + cons. Otherwise, below, it is sampled on the back image,
                             // shifted by the front image's width.
-                            if (x - iCX - iCons >= 0 && y >= 0 && (x - iCX - iCons) <= bImages[CurImage1].Width && y <= bImages[CurImage1].Height)
+                            if (x - iCX - iCons >= 0 && y >= 0 && (x - iCX - iCons) < bImages[CurImage1].Width && y < bImages[CurImage1].Height)
                             {
                                 cColor = bImages[CurImage1].GetPixel(x - iCX - iCons, y);
                                 // Any colour other than these three is wall, so antialiased or
@@ -483,7 +485,7 @@ namespace Caver
                         }
                         else
                         {
-                            if (x - iCX - iCons - bImages[CurImage1].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage1].Width) <= bImages[CurImage2].Width && y <= bImages[CurImage2].Height)
+                            if (x - iCX - iCons - bImages[CurImage1].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage1].Width) < bImages[CurImage2].Width && y < bImages[CurImage2].Height)
                             {
                                 cColor = bImages[CurImage2].GetPixel(x - iCX - iCons - bImages[CurImage1].Width, y);
                                 if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
@@ -508,7 +510,7 @@ namespace Caver
                         //Relative to Image2
                         if (iCons + iCX + bImages[CurImage2].Width > x)
                         {
-                            if (x - iCX - iCons >= 0 && y >= 0 && (x - iCX - iCons) <= bImages[CurImage2].Width && y <= bImages[CurImage2].Height)
+                            if (x - iCX - iCons >= 0 && y >= 0 && (x - iCX - iCons) < bImages[CurImage2].Width && y < bImages[CurImage2].Height)
                             {
                                 cColor = bImages[CurImage2].GetPixel(x - iCX - iCons, y);
                                 if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
@@ -529,7 +531,7 @@ namespace Caver
                         }
                         else
                         {
-                            if (x - iCX - iCons - bImages[CurImage2].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage2].Width) <= bImages[CurImage1].Width && y <= bImages[CurImage1].Height)
+                            if (x - iCX - iCons - bImages[CurImage2].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage2].Width) < bImages[CurImage1].Width && y < bImages[CurImage1].Height)
                             {
                                 cColor = bImages[CurImage1].GetPixel(x - iCX - iCons - bImages[CurImage2].Width, y);
                                 if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
@@ -705,6 +707,11 @@ namespace Caver
 
         private void frmMain_Closed(object sender, System.EventArgs e)
         {
+            tmrMove.Enabled = false;
+            tmrSuspend.Enabled = false;
+            ReleasePowerRequirement(hBacklight);
+            DisposeBackBuffer();
+            myTextBrush.Dispose(); myWhiteBrush.Dispose(); myBlackBrush.Dispose(); myFont.Dispose();
 
             for (int i = 1; i < 999; i++)
             {

@@ -178,9 +178,10 @@ namespace Caver
 				tmpThumb.Tag = Convert.ToString(LevelCount) ;
 
 				tmpThumb.SizeMode = PictureBoxSizeMode.StretchImage ;
-				// Both sides scale by RatioX, so the thumbnail keeps its 2:3 shape.
-				tmpThumb.Width = (int) ( 20 * RatioX ) ;
-				tmpThumb.Height = (int) ( 30 * RatioX ) ;
+				// In 240x320 layout units, which ResizeAll below scales by FRatioX and FRatioY, as
+				// tmrResize_Tick does.
+				tmpThumb.Width = 20 ;
+				tmpThumb.Height = 30 ;
 				// Level 1 starts selected, so it starts at double size.
 				if( LevelCount == 1)
 				{
@@ -190,7 +191,7 @@ namespace Caver
 
 				tmpThumb.Left = pnlImages.Width / 2 - tmpThumb.Width / 2;
 				if( LevelCount > 1 )
-					tmpThumb.Left += (int) ( 40 * RatioX ) + (int) ( (LevelCount - 1) * 2 * RatioX + (int) ( ( LevelCount - 2 ) * 20 * RatioX ) ) ;
+					tmpThumb.Left += 40 + (LevelCount - 1) * 2 + ( LevelCount - 2 ) * 20 ;
 
 				tmpThumb.Top = pnlImages.Height / 2 - tmpThumb.Height / 2;
 

@@ -15,6 +15,13 @@ void *SetPowerRequirement(const uint16_t *device, int state, uint32_t flags, voi
     return (void *)1;
 }
 
+/* Gives a power requirement back: there is nothing to give back here. */
+int ReleasePowerRequirement(void *handle)
+{
+    (void)handle;
+    return 0;
+}
+
 /* Keeps the device from suspending: nothing suspends here. */
 void SystemIdleTimerReset(void)
 {
