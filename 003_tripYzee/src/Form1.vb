@@ -390,6 +390,7 @@ Partial Public Class Main
             Catch ex As Exception
                 Return False
             End Try
+            Return True
 
         ElseIf WriteRead = "Read" Then
 
@@ -434,6 +435,8 @@ Partial Public Class Main
                     ' both options are read as False.
                     If strLine1 = "END" Then strLine1 = "False,False"
                     strIn2 = Split(strLine1, ",")
+                    ' A short or non-boolean flags line throws here and is handled below.
+                    strIn2 = New String() {CStr(CBool(strIn2(0))), CStr(CBool(strIn2(1)))}
                 Catch ex As Exception
                     ' If the flags line cannot be read, the bonus and wild settings already in
                     ' memory are kept.
@@ -643,6 +646,7 @@ Partial Public Class Main
             FRM.DisplayTripScores = False
             FRM.ShowDialog()
         End If
+        FRM.Dispose()
 
     End Sub
 
@@ -651,6 +655,7 @@ Partial Public Class Main
         Dim AboutMe As New frmAbout
 
         AboutMe.ShowDialog()
+        AboutMe.Dispose()
 
     End Sub
 
@@ -856,7 +861,9 @@ Public Class PictureButton
         If Text.Length > 0 Then
             Dim txtSize As SizeF = e.Graphics.MeasureString(Text, Font)
             ' Text is centred. A text 40 wide in a 100-wide client area starts at x = 30.
-            e.Graphics.DrawString(Text, Font, New SolidBrush(ForeColor), (ClientSize.Width - txtSize.Width) / 2, (ClientSize.Height - txtSize.Height) / 2)
+            Using textBrush As New SolidBrush(ForeColor)
+                e.Graphics.DrawString(Text, Font, textBrush, (ClientSize.Width - txtSize.Width) / 2, (ClientSize.Height - txtSize.Height) / 2)
+            End Using
         End If
 
         MyBase.OnPaint(e)

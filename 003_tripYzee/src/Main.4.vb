@@ -141,6 +141,8 @@ Partial Public Class Main
         ' well.
         GoToTurn()
         DrawRolls(intRollCount)
+        g.Dispose() : BKbrush.Dispose() : BKgrid.Dispose() : BkPnl.Dispose() : Yellow.Dispose() : C1.Dispose() : C2.Dispose() : C3.Dispose() : C4.Dispose()
+        pFnt.Dispose() : pFntV.Dispose() : ptFnt.Dispose() : pn.Dispose() : bgrid.Dispose()
     End Sub
     Private Sub DrawPlayerScoreSheet()
         Dim g As Graphics = Me.CreateGraphics
@@ -214,6 +216,7 @@ Partial Public Class Main
         For i = 0 To 6
             g.DrawString(aPT(i), ptFnt, BKbrush, (75 + ((CInt(Me.xPanelLocation / SF)) - 88)) * SF, (smy + 4 + 16 * i) * SF)
         Next
+        g.Dispose() : blpn.Dispose() : BKbrush.Dispose() : pFnt.Dispose() : ptFnt.Dispose()
 
     End Sub
     Private Sub DrawRolls(ByVal RollCount As Integer)
@@ -248,6 +251,7 @@ Partial Public Class Main
                 g.FillEllipse(Circle, (193 + i * j) * SF, (251) * SF, 8 * SF, 8 * SF)
             Next
         End If
+        g.Dispose() : BKbrush.Dispose() : BKgrid.Dispose() : BKscr.Dispose() : Circle.Dispose() : LilCircle.Dispose() : rngrid.Dispose()
     End Sub
     Private Sub DrawDiceSquare(ByVal x As Integer, ByVal y As Integer, ByVal r As Integer, ByVal w As Integer, ByVal h As Integer, ByVal BKcolor As System.Drawing.Color, ByVal Filletcolor As System.Drawing.Color)
 
@@ -269,6 +273,7 @@ Partial Public Class Main
         DrawFillet("tl", x, y, r, BKcolor, Filletcolor)
 
         g.DrawRectangle(p1, x, y, w, h)
+        g.Dispose() : p1.Dispose() : bgbrush.Dispose()
     End Sub
     Private Sub DrawFillet(ByVal Corner As String, ByVal cx As Integer, ByVal cy As Integer, ByVal r As Integer, ByVal BKcolor As System.Drawing.Color, ByVal Filletcolor As System.Drawing.Color)
         Dim fb, bgbrush As Brush
@@ -313,7 +318,7 @@ Partial Public Class Main
         ' 2r above it.
         g.FillRectangle(fb, x, y, r, r)
         g.FillEllipse(bgbrush, X2, Y2, 2 * r, 2 * r)
-        g.Dispose()
+        g.Dispose() : fb.Dispose() : bgbrush.Dispose()
     End Sub
     Private Sub PopPadLabelArray()
         ' aPL holds 16 labels for sheet rows 1 to 16, read as aPL(i - 1). aPT holds 7 entries for
@@ -618,6 +623,7 @@ Partial Public Class Main
         g.FillEllipse(txtBrush, Xloc * SF, Yloc * SF, 2 * rad * SF, 2 * rad * SF)
         g.FillEllipse(txtBrush, (Xloc - 2 * rad + Sizex) * SF, Yloc * SF, 2 * rad * SF, 2 * rad * SF)
         g.DrawString(CPName, pfnt, txtBrush2, (Xloc + rad) * SF, (Yloc + 2) * SF)
+        g.Dispose() : txtBrush.Dispose() : txtBrush2.Dispose() : BKbrush.Dispose() : d1.Dispose() : pfnt.Dispose() : pn.Dispose() : rngrid.Dispose() : LilCircle.Dispose()
         DrawPlayerScoreSheet()
 
     End Sub

@@ -118,9 +118,9 @@ Partial Public Class Main
                             intNext += 1
                             If intNext > intLast Then Return 30
                         Else
-                            ' The wild 30 is only reached here, after a start face 1 to 3 was
-                            ' found and a following face was missing. Five 4s, 5s or 6s never get
-                            ' to this line.
+                            ' The wild 30 is reached here after a start face 1 to 3 was found
+                            ' and a following face was missing. Five 4s, 5s or 6s never get to
+                            ' this line; they get the wild 30 after the loop.
                             If BolYWild And DiceTotal(12) = 50 Then
                                 intTot = 30
                             Else
@@ -131,6 +131,7 @@ Partial Public Class Main
                     Next j
                 End If
             Next i
+            If BolYWild And DiceTotal(12) = 50 Then intTot = 30
         ElseIf DieCount = 11 Then 'large straight
             Dim blnNotStraight As Boolean = True
             ' A large straight sums to 15 (1-5) or 20 (2-6). The sum alone is not enough, e.g.
@@ -154,6 +155,9 @@ Partial Public Class Main
                         intTot = 0
                     End If
                 End If
+            ElseIf BolYWild And DiceTotal(12) = 50 Then
+                ' Five of any other face, e.g. five 6s, score the wild 40 here.
+                intTot = 40
             End If
         ElseIf DieCount = 12 Then 'five of a kine test
             Dim i As Integer

@@ -514,7 +514,10 @@ Partial Public Class Main
             ' An unknown name returns no stream, so New Bitmap fails into the catch and the caller
             ' gets Nothing after the message box. The stream is closed in Finally on both paths.
             input = Me.GetType().Assembly.GetManifestResourceStream(imageName)
-            bm = New Bitmap(input)
+            ' A copy, since a bitmap made from a stream needs that stream for as long as it lives.
+            Using img As New Bitmap(input)
+                bm = New Bitmap(img)
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally
@@ -535,7 +538,10 @@ Partial Public Class Main
         Dim bm As Bitmap = Nothing
         Try
             input = Me.GetType().Assembly.GetManifestResourceStream(imageName)
-            bm = New Bitmap(input)
+            ' A copy, since a bitmap made from a stream needs that stream for as long as it lives.
+            Using img As New Bitmap(input)
+                bm = New Bitmap(img)
+            End Using
         Catch ex As Exception
             MessageBox.Show(ex.Message)
         Finally

@@ -222,12 +222,11 @@ Partial Public Class Main
 #End Region
     Dim P1Color As Color = Color.Orange
     Dim P2Color As Color = Color.Yellow
+    '//Option Values
+    Dim SF As Integer = 1
 #Region " Multi Panels Fix "
     Dim xPanelLocation As Integer = 88 * SF
 #End Region
-
-    '//Option Values
-    Dim SF As Integer = 1
     ''' <summary>
     ''' Three flags, indexes 0 to 2.
     ''' </summary>

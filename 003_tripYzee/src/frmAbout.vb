@@ -30,7 +30,7 @@ Public Class frmAbout
         ' 1. The cap keeps each text offset at most twice its 96-dpi value.
         Dim m As Integer = e.Graphics.DpiX / 96
         If m > 2 Then m = 2
-        Dim g As Graphics = Me.CreateGraphics()
+        Dim g As Graphics = e.Graphics
         e.Graphics.DrawImage(backgroundimage, Me.ClientRectangle, New Rectangle(0, 0, backgroundimage.Width, backgroundimage.Height), GraphicsUnit.Pixel)
         Dim p As New Pen(Color.Orange)
         Dim f1, f2, f3, T As Font
@@ -42,7 +42,7 @@ Public Class frmAbout
         Dim b2 As New SolidBrush(Color.Red)
         ' Four rectangles, each inset one pixel further, form a 4-pixel border.
         For a As Int32 = 0 To 3
-            g.DrawRectangle(p, a, a, Width - 2 * a, Height - 2 * a)
+            g.DrawRectangle(p, a, a, ClientSize.Width - 1 - 2 * a, ClientSize.Height - 1 - 2 * a)
         Next
         g.DrawString("TripYzee!", T, b, 48 * m, 16 * m)
         g.DrawString("Created by: Jane D.", f3, b2, 16 * m + 0, 48 * m)
@@ -51,6 +51,7 @@ Public Class frmAbout
         g.DrawString("FREEWARE", f1, b2, 77 * m, 120 * m)
         g.DrawString("A Sample Studio Product", f2, b2, 77 * m, 132 * m)
         g.DrawString("Thanks to Sam B. for the Red Dice!", f2, b2, 5 * m, 156 * m)
+        p.Dispose() : f1.Dispose() : f2.Dispose() : f3.Dispose() : T.Dispose() : b.Dispose() : b2.Dispose()
     End Sub
 
     Private Sub btnClose_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnClose.Click

@@ -93,7 +93,7 @@ Public Class frmScores
     ''' </summary>
     Private Sub FormSize(ByVal ShowTrip As Boolean)
         If Not ShowTrip Then
-            Me.Size = New Size(Me.Width, Me.Height + 0.6066)
+            Me.Size = New Size(Me.Width, Me.Height * 0.6066)
             Me.Panel6.Location = New Point(Me.Panel6.Location.X, Me.Panel1.Location.Y)
             Me.btnClose.Location = New Point(Me.btnClose.Location.X, Me.Panel6.Location.Y + Me.Panel6.Height + 12)
             Me.Panel1.Visible = False
@@ -136,7 +136,8 @@ Public Class frmScores
         If HiScores(1) = "" Then
             HiScores(0) = "Shoe"
             HiScores(1) = "10"
-        ElseIf HiScores(3) = "" Then
+        End If
+        If HiScores(3) = "" Then
             HiScores(2) = "Snoopy"
             HiScores(3) = "10"
         End If
@@ -144,14 +145,15 @@ Public Class frmScores
     End Function
 
     Private Sub frmScores_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles MyBase.Paint
-        Dim g As Graphics = Me.CreateGraphics
+        Dim g As Graphics = e.Graphics
         Dim BorderCounter As Int32
         Dim border As Pen = New Pen(Color.Orange)
         ' Draws four 1-pixel rectangles, each inset one more pixel, which makes a 4-pixel orange
         ' border.
         For BorderCounter = 0 To 3
-            g.DrawRectangle(border, BorderCounter, BorderCounter, Me.Width - (2 * BorderCounter), Me.Height - (2 * BorderCounter))
+            g.DrawRectangle(border, BorderCounter, BorderCounter, Me.ClientSize.Width - 1 - (2 * BorderCounter), Me.ClientSize.Height - 1 - (2 * BorderCounter))
         Next
+        border.Dispose()
 
     End Sub
 

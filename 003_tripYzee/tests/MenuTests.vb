@@ -32,6 +32,11 @@ Public Class MenuTests
             TestGame.Roll(frm)
             Assert.Equal(40, frm.pbxD1.Image.Width)
         End Using
+        ' A settings file that ends after the skin line keeps the names.
+        IO.File.WriteAllText(IO.Path.Combine(TestGame.Folder, "opt"), "Cy,Di" & vbCrLf & "\red" & vbCrLf)
+        Using frm As Main = TestGame.Open(keepFiles:=True)
+            Assert.Equal("Cy", frm.P1Name)
+        End Using
     End Sub
 
     <Fact>
@@ -58,6 +63,8 @@ Public Class MenuTests
                     Assert.Equal("120", dlg.lblYScore.Text)
                     Assert.Equal("Bob", dlg.lblTName.Text)
                     Assert.Equal("300", dlg.lblTScore.Text)
+                    ' Without the trip scores the form ends a little below the Close button.
+                    Assert.InRange(dlg.ClientSize.Height - dlg.btnClose.Bottom, 0, 30)
                     dlg.btnClose.PerformClick()
                 End Sub)
         End Using
@@ -67,12 +74,19 @@ Public Class MenuTests
     Public Sub AboutOpensAndCloses()
         Using frm As Main = TestGame.Open()
             Dim shown As Boolean = False
+            Dim corner As Integer
             TestGame.OnDialog(Of frmAbout)(Sub() frm.mnuAbout.PerformClick(),
                 Sub(dlg)
                     shown = dlg.Visible
+                    ' The border is painted on the paint event's own surface.
+                    Using bmp As New Bitmap(dlg.Width, dlg.Height)
+                        dlg.DrawToBitmap(bmp, New Rectangle(0, 0, dlg.Width, dlg.Height))
+                        corner = bmp.GetPixel(0, 0).ToArgb()
+                    End Using
                     dlg.btnClose.PerformClick()
                 End Sub)
             Assert.True(shown)
+            Assert.Equal(Color.Orange.ToArgb(), corner)
         End Using
     End Sub
 

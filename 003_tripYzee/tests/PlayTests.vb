@@ -189,7 +189,7 @@ Public Class PlayTests
     End Sub
 
     <Fact>
-    Public Sub YzeeBonusAddsAHundredAndYzeeWildFillsTheFullHouse()
+    Public Sub YzeeBonusAddsAHundredAndYzeeWildFillsTheFullHouseAndTheStraights()
         Using frm As Main = TestGame.Open()
             TestGame.OnDialog(Of frmGridView)(Sub() frm.mnuOptions.PerformClick(),
                 Sub(dlg)
@@ -205,6 +205,12 @@ Public Class PlayTests
             TestGame.RollAs(frm, 4, 4, 4, 4, 4)
             TestGame.Score(frm.txtSFH)
             Assert.Equal("25", frm.txtSFH.Text)
+            TestGame.RollAs(frm, 5, 5, 5, 5, 5)
+            TestGame.Score(frm.txtSSS)
+            Assert.Equal("30", frm.txtSSS.Text)
+            TestGame.RollAs(frm, 6, 6, 6, 6, 6)
+            TestGame.Score(frm.txtSLS)
+            Assert.Equal("40", frm.txtSLS.Text)
         End Using
     End Sub
 
