@@ -116,7 +116,7 @@ namespace ScoreServer
             catch (System.Security.Cryptography.CryptographicException) { return "ERROR: the data could not be decoded"; }
 
             Dictionary<string, string> fields = new Dictionary<string, string>();
-            foreach (string line in text.TrimEnd('\0').Split(new[] { "\r\n", "\n" }, StringSplitOptions.RemoveEmptyEntries))
+            foreach (string line in text.Split(new[] { "\r\n", "\n" }, StringSplitOptions.RemoveEmptyEntries))
             {
                 int colon = line.IndexOf(':');
                 if (colon > 0) fields[line.Substring(0, colon)] = line.Substring(colon + 1);
