@@ -14,10 +14,10 @@ namespace Caver {
         // erstellt Highscore XML
         static private string KeySeed = "KEY_SEED_PLACEHOLDER";
 
-        private frmMain StartMother;
-        private frmStart MotherMother;
+        private frmMain MainMother;
+        private frmStart StartMother;
 
-        public long iHighscore = (long)0;
+        public long iHighscore = 0;
 
         #region app own code
 
@@ -45,19 +45,19 @@ namespace Caver {
         }
 
         public void MyMother(frmMain frm, frmStart frm2) {
-            this.StartMother = frm;
-            this.MotherMother = frm2;
+            this.MainMother = frm;
+            this.StartMother = frm2;
 
-            Functions.ResizeAll(this, MotherMother.FRatioX, MotherMother.FRatioY);
+            Functions.ResizeAll(this, StartMother.FRatioX, StartMother.FRatioY);
 
             this.lblScore.Text = System.Convert.ToString(this.iHighscore);
             this.lblHl.Text = "Highscore - " + this.sLevel;
 
-            this.sDiff = this.FormatDiff(this.MotherMother.myScrollingVelocity);
+            this.sDiff = this.FormatDiff(this.StartMother.myScrollingVelocity);
             this.lblDiff.Text = "Difficulty: " + this.sDiff;
 
-            this.txtUsername.Text = this.MotherMother.OnlineUser;
-            this.txtPassword.Text = this.MotherMother.OnlinePass;
+            this.txtUsername.Text = this.StartMother.OnlineUser;
+            this.txtPassword.Text = this.StartMother.OnlinePass;
 
             this.LoadHighScore();
             if (this.iHighscore <= System.Convert.ToInt64(this.lbl10p.Text)) {
@@ -101,7 +101,7 @@ namespace Caver {
                     if (r.Name == "Username") {
                         this.txtUsername.Text = r.ReadElementContentAsString();
                     }
-                    if (r.Name == "platz" && r.AttributeCount > 0 && r.GetAttribute("level") == System.Convert.ToString(this.sLevel) && r.GetAttribute("difficulty") == System.Convert.ToString(this.sDiff)) {
+                    if (r.Name == "platz" && r.AttributeCount > 0 && r.GetAttribute("level") == this.sLevel && r.GetAttribute("difficulty") == this.sDiff) {
                         iNr = System.Convert.ToInt32(r.GetAttribute("platz"));
 
                         if (iNr == 1) {
@@ -515,17 +515,9 @@ namespace Caver {
                     HashC[2] = img.GetPixel(240, 300);
                     HashC[3] = img.GetPixel(320, 400);
 
-                    byte g = (byte) 0;
-                    byte b = (byte) 0;
-                    byte r = (byte) 0;
-
                     HashS = "";
                     for (int j = 0; j < 4; j++) {
-                        g = HashC[j].G;
-                        b = HashC[j].B;
-                        r = HashC[j].R;
-
-                        HashS += String.Format("{0},{1},{2};", r, g, b);
+                        HashS += String.Format("{0},{1},{2};", HashC[j].R, HashC[j].G, HashC[j].B);
                     }
 
                     hashString += sNr + "_" + HashS + "-";
@@ -541,16 +533,16 @@ namespace Caver {
             PostData += "pass:" + this.txtPassword.Text + "\r\n";
             PostData += "diff:" + this.sDiff + "\r\n";
             PostData += "score:" + this.lblScore.Text + "\r\n";
-            PostData += "version:" + this.MotherMother.myVersion + "\r\n";
+            PostData += "version:" + this.StartMother.myVersion + "\r\n";
 
             string PostData2 = GInvaders.Crypto.encrypt3des(PostData, KeySeed);
 
             this.lblStatus.Text = "Status: sending data to server...";
-            string homepage = this.PostSubmit(PostData2, submitUrl);
+            string response = this.PostSubmit(PostData2, submitUrl);
 
-            this.txtResponse.Text = "Server response:\r\n\r\n" + homepage.Replace("ERROR: ", "").Replace("SUCCESS: ", "");
+            this.txtResponse.Text = "Server response:\r\n\r\n" + response.Replace("ERROR: ", "").Replace("SUCCESS: ", "");
 
-            if (homepage == "" || !homepage.StartsWith("SUCCESS")) {
+            if (response == "" || !response.StartsWith("SUCCESS")) {
                 // error
                 this.lblStatus.Text = "An error occured! Try again?";
 
@@ -575,8 +567,8 @@ namespace Caver {
             PostData = "" + sb;
 
 
-            string homeurl = "";
-            HttpWebResponse HtttpWResponse = null;
+            string responseText = "";
+            HttpWebResponse HttpWResponse = null;
 
             Uri uri = new Uri(URL);
             HttpWebRequest HttpWReq = null;
@@ -597,7 +589,7 @@ namespace Caver {
                     byte[] data = utf8Encoding.GetBytes(PostData);
                     requestStream.Write(data, 0, data.Length);
                 }
-                HtttpWResponse = (HttpWebResponse) HttpWReq.GetResponse();
+                HttpWResponse = (HttpWebResponse) HttpWReq.GetResponse();
             } catch (WebException we) {
                 MessageBox.Show("Couldn't connect to server! Are you online?");
                 string strResult = "ERROR: Connection failed!\r\n\r\n" + we.Message;
@@ -615,15 +607,15 @@ namespace Caver {
             }
 
             // read HTML answer
-            using (Stream st = HtttpWResponse.GetResponseStream()) {
+            using (Stream st = HttpWResponse.GetResponseStream()) {
                 using (StreamReader stIn = new System.IO.StreamReader(st, Encoding.UTF8)) {
-                    homeurl = stIn.ReadToEnd();
+                    responseText = stIn.ReadToEnd();
                 }
             }
             // close http connection
-            HtttpWResponse.Close();
+            HttpWResponse.Close();
 
-            return homeurl;
+            return responseText;
         }
         #endregion
 
@@ -651,19 +643,19 @@ namespace Caver {
 
         private void pictBack_Click(object sender, System.EventArgs e) {
             this._fExitAppOnClose = false;
-            this.StartMother._fExitAppOnClose = false;
-            this.StartMother.Close();
-            this.MotherMother.UpdatePreview();
-            this.MotherMother.Show();
+            this.MainMother._fExitAppOnClose = false;
+            this.MainMother.Close();
+            this.StartMother.UpdatePreview();
+            this.StartMother.Show();
             this.Close();
         }
 
         private void pictRestart_Click(object sender, System.EventArgs e) {
             this._fExitAppOnClose = false;
-            this.StartMother._fExitAppOnClose = false;
-            this.StartMother.Close();
-            this.MotherMother.Show();
-            this.MotherMother.RestartGame();
+            this.MainMother._fExitAppOnClose = false;
+            this.MainMother.Close();
+            this.StartMother.Show();
+            this.StartMother.RestartGame();
             this.Close();
         }
 
@@ -727,8 +719,8 @@ namespace Caver {
             if (txtUsername.Text.Length < 1 || txtPassword.Text.Length < 1) {
                 MessageBox.Show("Please enter your registration data!");
             } else {
-                this.MotherMother.OnlinePass = this.txtPassword.Text;
-                this.MotherMother.OnlineUser = this.txtUsername.Text;
+                this.StartMother.OnlinePass = this.txtPassword.Text;
+                this.StartMother.OnlineUser = this.txtUsername.Text;
 
                 this.ShowPanel(this.pnlSubmit2, this.pnlSubmit);
                 this.tmrStartPost.Enabled = true;
