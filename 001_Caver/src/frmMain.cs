@@ -298,7 +298,7 @@ namespace Caver
                 {
                     if (StartImage != null)
                     {
-                        this.myBackBufferGraphics.DrawImage(StartImage, new Rectangle((int)((double)cx - 200.0 * StartMother.FRatioX + 0.5), 0, (int)((double)StartImage.Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(StartImage, new Rectangle((int)(cx - 200.0 * StartMother.FRatioX + 0.5), 0, (int)(StartImage.Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
 
@@ -307,30 +307,30 @@ namespace Caver
                     // The front image has scrolled fully off the left edge once its right edge, at
                     // cx + cons + scaled width, is below zero. Its width then moves into cons and
                     // the other slot becomes the front.
-                    if (((double)bImages[CurImage1].Width * StartMother.RatioX) + 0.5 + ((double)cx) + cons < 0.0 && iFront == 1)
+                    if ((bImages[CurImage1].Width * StartMother.RatioX) + 0.5 + cx + cons < 0.0 && iFront == 1)
                     {
                         // cons sums the scaled widths of images already scrolled past, so cx +
                         // cons is always the left edge of the front image. For example, with width
                         // 240, cx = -245 and cons = 0, the edge is at -5. cons then becomes 240
                         // and the new front image starts at -5.
-                        cons += (int)((double)bImages[CurImage1].Width * StartMother.RatioX + 0.5);
+                        cons += (int)(bImages[CurImage1].Width * StartMother.RatioX + 0.5);
 
                         // This slot jumps two images ahead, past the one the other slot already
                         // holds.
                         CurImage1 = NextImage(CurImage1);
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + (double)aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)(cx + aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                         iFront = 2;
                     }
                 }
 
                 if (bImages[CurImage2] != null)
                 {
-                    if (((double)bImages[CurImage2].Width * StartMother.RatioX + 0.5 + ((double)cx) + cons < 0) && iFront == 2)
+                    if ((bImages[CurImage2].Width * StartMother.RatioX + 0.5 + cx + cons < 0) && iFront == 2)
                     {
-                        cons += (int)((double)bImages[CurImage2].Width * StartMother.RatioX + 0.5);
+                        cons += (int)(bImages[CurImage2].Width * StartMother.RatioX + 0.5);
 
                         CurImage2 = NextImage(CurImage2);
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + (double)aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)(cx + aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                         iFront = 1;
                     }
                 }
@@ -340,18 +340,18 @@ namespace Caver
                 // of the play area.
                 if (iFront == 1)
                 {
-                    this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + cons), 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
-                    if ((int)((double)cx + cons + ((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
+                    this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle(cx + cons, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                    if ((int)(cx + cons + (aImages[CurImage1].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
                     {
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + (double)aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)(cx + aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
                 else if (iFront == 2)
                 {
-                    this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)((double)cx + cons), 0, (int)((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
-                    if ((int)((double)cx + cons + ((double)aImages[CurImage2].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
+                    this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle(cx + cons, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                    if ((int)(cx + cons + (aImages[CurImage2].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
                     {
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)((double)cx + (double)aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)((double)aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)(cx + aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
 
@@ -404,7 +404,7 @@ namespace Caver
                     // divided by RatioX to get unscaled level pixels. For example, cx = -1000, X =
                     // 40 and RatioX = 1 give 1040. A non-zero HighScore also stops OnPaint
                     // drawing, so the Game Over frame stays on screen.
-                    HighScore = (int)((((double)cx * -1) + (double)iPosX) * (1 / StartMother.RatioX) + 0.5);
+                    HighScore = (int)((iPosX - cx) * (1 / StartMother.RatioX) + 0.5);
                     // The high score form opens on this timer's first tick, 1000 ms later, leaving
                     // the Game Over frame visible in the meantime.
                     tmrHighscore.Enabled = true;
@@ -414,10 +414,10 @@ namespace Caver
                 this.myBackBufferGraphics.FillRectangle(myWhiteBrush, 0, 0, (int)(60 * StartMother.FRatioX), (int)(15 * StartMother.FRatioY));
                 // This is the same distance formula as the score. It is drawn only once positive,
                 // and shifted left by 7 scaled pixels per digit so the number stays right-aligned.
-                int iMWW = (int)((((double)cx * -1) + (double)iPosX) * (1 / StartMother.RatioX) + 0.5);
-                if (iMWW > 0)
+                int iDistance = (int)((iPosX - cx) * (1 / StartMother.RatioX) + 0.5);
+                if (iDistance > 0)
                 {
-                    this.myBackBufferGraphics.DrawString(Convert.ToString(iMWW), this.myFont, this.myBlackBrush, (int)(49 * StartMother.FRatioX) - (Convert.ToString(iMWW).Length * (int)(7 * StartMother.FRatioX)), 0f); //7 is default
+                    this.myBackBufferGraphics.DrawString(Convert.ToString(iDistance), this.myFont, this.myBlackBrush, (int)(49 * StartMother.FRatioX) - (Convert.ToString(iDistance).Length * (int)(7 * StartMother.FRatioX)), 0f); //7 is default
                 }
                 e.Graphics.DrawImage(this.myBackBuffer, 0, 0);
                 this.myLastPaint = now;
@@ -440,13 +440,13 @@ namespace Caver
                     // Screen coordinates are mapped into bitmap pixels using the size of the
                     // CurImage1 bitmap, so every level image is treated as having those
                     // proportions.
-                    fFactorX = (double)bImages[CurImage1].Width / (double)FullArea.Width;
-                    fFactorY = (double)bImages[CurImage1].Height / (double)FullArea.Height;
+                    fFactorX = (double)bImages[CurImage1].Width / FullArea.Width;
+                    fFactorY = (double)bImages[CurImage1].Height / FullArea.Height;
                 }
-                x = (int)((double)x * fFactorX);
-                y = (int)((double)y * fFactorY);
-                int iCX = (int)((double)cx * fFactorX);
-                int iCons = (int)((double)cons * fFactorX);
+                x = (int)(x * fFactorX);
+                y = (int)(y * fFactorY);
+                int iCX = (int)(cx * fFactorX);
+                int iCons = (int)(cons * fFactorX);
 
                 // Points left of the level's start edge, over the start image, are never tested.
                 if (x - iCX > 0)
@@ -657,20 +657,18 @@ namespace Caver
                 this.StartImage = new Bitmap(StartupPath + "/gfx/" + this.sLevel + "/" + this.Texture + "000.png");
             }
 
-            var ass = Assembly.GetExecutingAssembly();
-
             if (File.Exists(StartupPath + "/gfx/" + sLevel + "/ball.png"))
             {
                 this.BallImage = new Bitmap(StartupPath + "/gfx/" + sLevel + "/ball.png");
             }
             else
             {
-                this.BallImage = new Bitmap(ass.GetManifestResourceStream("Caver.ball.png"));
+                this.BallImage = new Bitmap(Assembly.GetExecutingAssembly().GetManifestResourceStream("Caver.ball.png"));
             }
 
             // Scroll speed is scaled to the screen and rounded: speed 4 at RatioX 1.5 gives 6 px
             // per tick.
-            this.Velocity = (int)((double)StartMother.myScrollingVelocity * StartMother.RatioX + 0.5);
+            this.Velocity = (int)(StartMother.myScrollingVelocity * StartMother.RatioX + 0.5);
 
             pnlLoading.Visible = true;
 
