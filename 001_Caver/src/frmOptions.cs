@@ -61,36 +61,36 @@ namespace Caver
             XmlNode root = doc.CreateElement("Options");
             doc.AppendChild(root);
 
-            XmlNode node1 = doc.CreateElement("option1");
+            XmlNode difficultyNode = doc.CreateElement("option1");
 
-            node1.InnerText = Convert.ToString(cmbDiff.Text);
-            root.AppendChild(node1);
-            XmlAttribute opt1 = doc.CreateAttribute("name");
-            opt1.InnerText = "difficulty";
+            difficultyNode.InnerText = cmbDiff.Text;
+            root.AppendChild(difficultyNode);
+            XmlAttribute difficultyName = doc.CreateAttribute("name");
+            difficultyName.InnerText = "difficulty";
             // This finds the node just appended, which holds only while each option element name
             // is used once.
-            root.SelectSingleNode("option1").Attributes.Append(opt1);
+            root.SelectSingleNode("option1").Attributes.Append(difficultyName);
 
-            XmlNode colnode = doc.CreateElement("option2");
-            colnode.InnerText = Convert.ToString(StartMother.CalX);
-            root.AppendChild(colnode);
-            XmlAttribute opt4 = doc.CreateAttribute("name");
-            opt4.InnerText = "calx";
-            root.SelectSingleNode("option2").Attributes.Append(opt4);
+            XmlNode calxNode = doc.CreateElement("option2");
+            calxNode.InnerText = Convert.ToString(StartMother.CalX);
+            root.AppendChild(calxNode);
+            XmlAttribute calxName = doc.CreateAttribute("name");
+            calxName.InnerText = "calx";
+            root.SelectSingleNode("option2").Attributes.Append(calxName);
 
-            XmlNode node2 = doc.CreateElement("option3");
-            node2.InnerText = Convert.ToString(StartMother.CalY);
-            root.AppendChild(node2);
-            XmlAttribute opt2 = doc.CreateAttribute("name");
-            opt2.InnerText = "caly";
-            root.SelectSingleNode("option3").Attributes.Append(opt2);
+            XmlNode calyNode = doc.CreateElement("option3");
+            calyNode.InnerText = Convert.ToString(StartMother.CalY);
+            root.AppendChild(calyNode);
+            XmlAttribute calyName = doc.CreateAttribute("name");
+            calyName.InnerText = "caly";
+            root.SelectSingleNode("option3").Attributes.Append(calyName);
 
-            XmlNode node3 = doc.CreateElement("option4");
-            node3.InnerText = Convert.ToString(StartMother.CalZ);
-            root.AppendChild(node3);
-            XmlAttribute opt3 = doc.CreateAttribute("name");
-            opt3.InnerText = "calz";
-            root.SelectSingleNode("option4").Attributes.Append(opt3);
+            XmlNode calzNode = doc.CreateElement("option4");
+            calzNode.InnerText = Convert.ToString(StartMother.CalZ);
+            root.AppendChild(calzNode);
+            XmlAttribute calzName = doc.CreateAttribute("name");
+            calzName.InnerText = "calz";
+            root.SelectSingleNode("option4").Attributes.Append(calzName);
 
             doc.Save(StartupPath + @"/settings.xml");
         }
