@@ -106,7 +106,7 @@ namespace Caver
         private static extern void SystemIdleTimerReset();
 
 
-        private int cons = 0;
+        private int scrolledWidth = 0;
         public Image lvlImage1;
         public Image lvlImage2;
         public Image bgImage;
@@ -305,53 +305,53 @@ namespace Caver
                 if (bImages[CurImage1] != null)
                 {
                     // The front image has scrolled fully off the left edge once its right edge, at
-                    // cx + cons + scaled width, is below zero. Its width then moves into cons and
-                    // the other slot becomes the front.
-                    if ((bImages[CurImage1].Width * StartMother.RatioX) + 0.5 + cx + cons < 0.0 && iFront == 1)
+                    // cx + scrolledWidth + scaled width, is below zero. Its width then moves into
+                    // scrolledWidth and the other slot becomes the front.
+                    if ((bImages[CurImage1].Width * StartMother.RatioX) + 0.5 + cx + scrolledWidth < 0.0 && iFront == 1)
                     {
-                        // cons sums the scaled widths of images already scrolled past, so cx +
-                        // cons is always the left edge of the front image. For example, with width
-                        // 240, cx = -245 and cons = 0, the edge is at -5. cons then becomes 240
-                        // and the new front image starts at -5.
-                        cons += (int)(bImages[CurImage1].Width * StartMother.RatioX + 0.5);
+                        // scrolledWidth sums the scaled widths of images already scrolled past, so
+                        // cx + scrolledWidth is always the left edge of the front image. For example,
+                        // with width 240, cx = -245 and scrolledWidth = 0, the edge is at -5.
+                        // scrolledWidth then becomes 240 and the new front image starts at -5.
+                        scrolledWidth += (int)(bImages[CurImage1].Width * StartMother.RatioX + 0.5);
 
                         // This slot jumps two images ahead, past the one the other slot already
                         // holds.
                         CurImage1 = NextImage(CurImage1);
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)(cx + aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)(cx + aImages[CurImage2].Width * StartMother.RatioX + 0.5) + scrolledWidth, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                         iFront = 2;
                     }
                 }
 
                 if (bImages[CurImage2] != null)
                 {
-                    if ((bImages[CurImage2].Width * StartMother.RatioX + 0.5 + cx + cons < 0) && iFront == 2)
+                    if ((bImages[CurImage2].Width * StartMother.RatioX + 0.5 + cx + scrolledWidth < 0) && iFront == 2)
                     {
-                        cons += (int)(bImages[CurImage2].Width * StartMother.RatioX + 0.5);
+                        scrolledWidth += (int)(bImages[CurImage2].Width * StartMother.RatioX + 0.5);
 
                         CurImage2 = NextImage(CurImage2);
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)(cx + aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)(cx + aImages[CurImage1].Width * StartMother.RatioX + 0.5) + scrolledWidth, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                         iFront = 1;
                     }
                 }
 
-                // The front image is drawn at cx + cons and the back image directly after it. The
-                // back image is drawn only when the front image ends at or before the right edge
-                // of the play area.
+                // The front image is drawn at cx + scrolledWidth and the back image directly after
+                // it. The back image is drawn only when the front image ends at or before the right
+                // edge of the play area.
                 if (iFront == 1)
                 {
-                    this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle(cx + cons, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
-                    if ((int)(cx + cons + (aImages[CurImage1].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
+                    this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle(cx + scrolledWidth, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                    if ((int)(cx + scrolledWidth + (aImages[CurImage1].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
                     {
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)(cx + aImages[CurImage1].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle((int)(cx + aImages[CurImage1].Width * StartMother.RatioX + 0.5) + scrolledWidth, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
                 else if (iFront == 2)
                 {
-                    this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle(cx + cons, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
-                    if ((int)(cx + cons + (aImages[CurImage2].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
+                    this.myBackBufferGraphics.DrawImage(aImages[CurImage2], new Rectangle(cx + scrolledWidth, 0, (int)(aImages[CurImage2].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                    if ((int)(cx + scrolledWidth + (aImages[CurImage2].Width * StartMother.RatioX + 0.5)) <= this.FullArea.Width)
                     {
-                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)(cx + aImages[CurImage2].Width * StartMother.RatioX + 0.5) + cons, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
+                        this.myBackBufferGraphics.DrawImage(aImages[CurImage1], new Rectangle((int)(cx + aImages[CurImage2].Width * StartMother.RatioX + 0.5) + scrolledWidth, 0, (int)(aImages[CurImage1].Width * StartMother.RatioX + 0.5), this.FullArea.Height));
                     }
                 }
 
@@ -446,7 +446,7 @@ namespace Caver
                 x = (int)(x * fFactorX);
                 y = (int)(y * fFactorY);
                 int iCX = (int)(cx * fFactorX);
-                int iCons = (int)(cons * fFactorX);
+                int iScrolledWidth = (int)(scrolledWidth * fFactorX);
 
                 // Points left of the level's start edge, over the start image, are never tested.
                 if (x - iCX > 0)
@@ -455,14 +455,14 @@ namespace Caver
                     if (iFront == 1)
                     {
                         //Relative to Image1
-                        if (iCons + iCX + bImages[CurImage1].Width > x)
+                        if (iScrolledWidth + iCX + bImages[CurImage1].Width > x)
                         {
                             // The point lies on the front image and is sampled at its offset from
-                            // cx + cons. Otherwise, below, it is sampled on the back image,
+                            // cx + scrolledWidth. Otherwise, below, it is sampled on the back image,
                             // shifted by the front image's width.
-                            if (x - iCX - iCons >= 0 && y >= 0 && (x - iCX - iCons) < bImages[CurImage1].Width && y < bImages[CurImage1].Height)
+                            if (x - iCX - iScrolledWidth >= 0 && y >= 0 && (x - iCX - iScrolledWidth) < bImages[CurImage1].Width && y < bImages[CurImage1].Height)
                             {
-                                cColor = bImages[CurImage1].GetPixel(x - iCX - iCons, y);
+                                cColor = bImages[CurImage1].GetPixel(x - iCX - iScrolledWidth, y);
                                 // Any colour other than these three is wall, so antialiased or
                                 // off-shade pixels count as a crash.
                                 if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
@@ -485,9 +485,9 @@ namespace Caver
                         }
                         else
                         {
-                            if (x - iCX - iCons - bImages[CurImage1].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage1].Width) < bImages[CurImage2].Width && y < bImages[CurImage2].Height)
+                            if (x - iCX - iScrolledWidth - bImages[CurImage1].Width >= 0 && y >= 0 && (x - iCX - iScrolledWidth - bImages[CurImage1].Width) < bImages[CurImage2].Width && y < bImages[CurImage2].Height)
                             {
-                                cColor = bImages[CurImage2].GetPixel(x - iCX - iCons - bImages[CurImage1].Width, y);
+                                cColor = bImages[CurImage2].GetPixel(x - iCX - iScrolledWidth - bImages[CurImage1].Width, y);
                                 if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     return true;
@@ -508,11 +508,11 @@ namespace Caver
                     if (iFront == 2)
                     {
                         //Relative to Image2
-                        if (iCons + iCX + bImages[CurImage2].Width > x)
+                        if (iScrolledWidth + iCX + bImages[CurImage2].Width > x)
                         {
-                            if (x - iCX - iCons >= 0 && y >= 0 && (x - iCX - iCons) < bImages[CurImage2].Width && y < bImages[CurImage2].Height)
+                            if (x - iCX - iScrolledWidth >= 0 && y >= 0 && (x - iCX - iScrolledWidth) < bImages[CurImage2].Width && y < bImages[CurImage2].Height)
                             {
-                                cColor = bImages[CurImage2].GetPixel(x - iCX - iCons, y);
+                                cColor = bImages[CurImage2].GetPixel(x - iCX - iScrolledWidth, y);
                                 if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     return true;
@@ -531,9 +531,9 @@ namespace Caver
                         }
                         else
                         {
-                            if (x - iCX - iCons - bImages[CurImage2].Width >= 0 && y >= 0 && (x - iCX - iCons - bImages[CurImage2].Width) < bImages[CurImage1].Width && y < bImages[CurImage1].Height)
+                            if (x - iCX - iScrolledWidth - bImages[CurImage2].Width >= 0 && y >= 0 && (x - iCX - iScrolledWidth - bImages[CurImage2].Width) < bImages[CurImage1].Width && y < bImages[CurImage1].Height)
                             {
-                                cColor = bImages[CurImage1].GetPixel(x - iCX - iCons - bImages[CurImage2].Width, y);
+                                cColor = bImages[CurImage1].GetPixel(x - iCX - iScrolledWidth - bImages[CurImage2].Width, y);
                                 if (cColor.ToArgb() != Color.White.ToArgb() && cColor.ToArgb() != Color.FromArgb(255, 0, 0).ToArgb() && cColor.ToArgb() != Color.FromArgb(0, 255, 0).ToArgb())
                                 {
                                     return true;
@@ -835,7 +835,7 @@ namespace Caver
             // The level starts 200 scaled pixels in, which matches the offset the start image is
             // drawn back by in OnPaint.
             this.cx = (int)(200 * StartMother.FRatioX + 0.5);
-            this.cons = 0;
+            this.scrolledWidth = 0;
             this.iFront = 1;
             pnlLoading.Visible = false;
             this.pictBack.Enabled = true;
