@@ -10,7 +10,7 @@ namespace GInvaders {
         #region Fields
 
         public AnimatedBitmap SpriteAnimatedBitmap;
-        public AnimatedBitmap ExplosionAnimatedBimap;
+        public AnimatedBitmap ExplosionAnimatedBitmap;
 
         public Sound explodeSound;
 
@@ -35,7 +35,7 @@ namespace GInvaders {
             : base(new Rectangle(0, 0, 10, 10), inBoundingRectangle) {
             SpriteAnimatedBitmap = new AnimatedBitmap(inSpriteBitmap);
 
-            ExplosionAnimatedBimap = new AnimatedBitmap(Variables.explosionBitmap);
+            ExplosionAnimatedBitmap = new AnimatedBitmap(Variables.explosionBitmap);
 
 
             SpriteRectangle.Width = SpriteAnimatedBitmap.FrameWidth;
@@ -147,12 +147,10 @@ namespace GInvaders {
                         hitChance *= 2;
 
                     }
-                    // The sprites' shared generator, so aliens drawn in the same tick roll apart.
-                    Random r = rand;
-
                     // Fires when 1..400 falls at or under the chance, e.g. shield 2 gives 2 in 400
-                    // per frame.
-                    if (r.Next(1, 401) <= hitChance) {
+                    // per frame. The sprites share one generator, so aliens drawn in the same tick
+                    // roll apart.
+                    if (rand.Next(1, 401) <= hitChance) {
                         frmMother.AlienFireIt(SpriteRectangle, Damage, shots);
 
                         if (shots > 0) {
@@ -178,11 +176,11 @@ namespace GInvaders {
 
             case AlienSpriteStates.exploding:
 
-                ExplosionAnimatedBimap.Draw(g, SpriteRectangle);
-                ExplosionAnimatedBimap.FrameNo += 1;
+                ExplosionAnimatedBitmap.Draw(g, SpriteRectangle);
+                ExplosionAnimatedBitmap.FrameNo += 1;
 
                 // The frame number wrapping to zero marks the last explosion frame drawn.
-                if (ExplosionAnimatedBimap.FrameNo == 0) {
+                if (ExplosionAnimatedBitmap.FrameNo == 0) {
                     State = AlienSpriteStates.invisible;
                     IsAlive = false;
                 }

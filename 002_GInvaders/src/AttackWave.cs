@@ -25,7 +25,7 @@ namespace GInvaders
             this.NoOfSprites = inNoOfSprites;
             this.SpriteValue = inSpriteValue;
             // The explosion sound plays once per wave built, not once per sprite.
-            if (Settings.PlaySound == true) {if (Settings.PlaySound == true) new Sound("GInvaders.sfx.explosion.wav");}
+            if (Settings.PlaySound == true) new Sound("GInvaders.sfx.explosion.wav");
             for (int i = 0; i < this.NoOfSprites; i++)
             {
                 // Variables.AlienSpritesIndex is left pointing at the last slot filled. Final02
@@ -63,7 +63,7 @@ namespace GInvaders
         /// </summary>
         private int NextAlienSpriteIndex()
         {
-            for (int i = 0; i < 255; i++)
+            for (int i = 0; i < Settings.MaxAlienSprites; i++)
             {
                 if (Variables.AlienSprites[i] == null) return i;
                 if (Variables.AlienSprites[i].IsAlive == false) return i;
@@ -311,8 +311,8 @@ namespace GInvaders
         {
             spriteWidth = sprite.SpriteRectangle.Width;
             spriteHeight = sprite.SpriteRectangle.Height;
-            Xf = ((float)(rect.Width - spriteWidth) / (float)100);
-            Yf = ((float)(rect.Height - spriteHeight) / (float)100);
+            Xf = (float)(rect.Width - spriteWidth) / 100;
+            Yf = (float)(rect.Height - spriteHeight) / 100;
         }
 
         /// <summary>
@@ -669,7 +669,7 @@ namespace GInvaders
                 moves.ScriptItems.Add(new SpriteScriptStepMove(R(speed, -2 * Xf), 0, Di(speed, 50)));
                 moves.ScriptItems.Add(new SpriteScriptStepMove(0, R(speed, 2 * Yf), Di(speed, 8)));
             }
-            moves.ScriptItems.Add(new SppriteScriptStepStop());
+            moves.ScriptItems.Add(new SpriteScriptStepStop());
             moves.ResetWave();
             return moves;
         }
@@ -717,7 +717,7 @@ namespace GInvaders
             {
                 moves.ScriptItems.Add(new SpriteScriptStepMove(R(speed,-3 * Xf), R(speed,-Yf), Di(speed,70)));
             }
-            moves.ScriptItems.Add(new SppriteScriptStepStop());
+            moves.ScriptItems.Add(new SpriteScriptStepStop());
             moves.ResetWave();
             return moves;
         }
@@ -746,7 +746,7 @@ namespace GInvaders
             moves.ScriptItems.Add(new SpriteScriptStepSetVisible(true));
 
             moves.ScriptItems.Add(new SpriteScriptStepMove(0, R(speed,1 * Yf), Di(speed,240)));
-            moves.ScriptItems.Add(new SppriteScriptStepStop());
+            moves.ScriptItems.Add(new SpriteScriptStepStop());
             moves.ResetWave();
             return moves;
         }
@@ -988,7 +988,7 @@ namespace GInvaders
 
         /// <summary>
         /// After one anticlockwise lap, the last leg is only 20 steps, so it stops 40 * Yf up at 60
-        /// percent height. SppriteScriptStepEveryoneHere follows, and then a repeating chase with
+        /// percent height. SpriteScriptStepEveryoneHere follows, and then a repeating chase with
         /// growing speed.
         /// </summary>
         public static AttackWave AntiClockSquareDanceMobAttack(int noOfSprites, int spriteValue, int spriteGap, int HitLimit, int Shots, int Damage, System.Drawing.Bitmap bitmap, System.Drawing.Rectangle boundingRectangle)
@@ -1014,7 +1014,7 @@ namespace GInvaders
             moves.ScriptItems.Add(new SpriteScriptStepMove(0, 2 * Yf, 50));
             moves.ScriptItems.Add(new SpriteScriptStepMove(2 * Xf, 0, 50));
             moves.ScriptItems.Add(new SpriteScriptStepMove(0, -2 * Yf, 20)); 
-            moves.ScriptItems.Add(new SppriteScriptStepEveryoneHere());
+            moves.ScriptItems.Add(new SpriteScriptStepEveryoneHere());
             moves.ScriptItems.Add(new SpriteScriptStepChase(1, 10));
             moves.ScriptItems.Add(new SpriteScriptStepLabel("Restart"));
             moves.ScriptItems.Add(new SpriteScriptStepChase(2, 20));
@@ -1045,7 +1045,7 @@ namespace GInvaders
             // on the length of a zero pause.
             if (pause > 0) moves.ScriptItems.Add(new SpriteScriptStepPause(pause));
             moves.ScriptItems.Add(new SpriteScriptStepMove(0, R(speed, 2 * Yf), Di(speed, 100)));
-            moves.ScriptItems.Add(new SppriteScriptStepStop());
+            moves.ScriptItems.Add(new SpriteScriptStepStop());
 
             foreach (ScriptedSprite sprite in moves.Sprites)
             {
@@ -1070,7 +1070,7 @@ namespace GInvaders
             moves.ScriptItems.Add(new SpriteScriptStepSetVisible(true));
             if (pause > 0) moves.ScriptItems.Add(new SpriteScriptStepPause(pause));
             moves.ScriptItems.Add(new SpriteScriptStepMove(0, R(speed, 2 * Yf), Di(speed, 100)));
-            moves.ScriptItems.Add(new SppriteScriptStepStop());
+            moves.ScriptItems.Add(new SpriteScriptStepStop());
 
             foreach (ScriptedSprite sprite in moves.Sprites)
             {
@@ -1096,7 +1096,7 @@ namespace GInvaders
             moves.ScriptItems.Add(new SpriteScriptStepSetVisible(true));
             if (pause > 0) moves.ScriptItems.Add(new SpriteScriptStepPause(pause));
             moves.ScriptItems.Add(new SpriteScriptStepMove(0, R(speed, 2 * Yf), Di(speed,100)));
-            moves.ScriptItems.Add(new SppriteScriptStepStop());
+            moves.ScriptItems.Add(new SpriteScriptStepStop());
 
             foreach (ScriptedSprite sprite in moves.Sprites)
             {

@@ -128,13 +128,13 @@ namespace GInvaders
        public static GameLevel Level07(ArrayList spriteBitmaps, Rectangle boundingRectangle)
         {
             GameLevel g = new GameLevel();
-            Bitmap nbb = spriteBitmaps[6] as Bitmap;
-            g.Waves.Add(AttackWave.Final01((boundingRectangle.Width / 6), (-50 - nbb.Height), 100, 200 * Settings.AlienShield, -3, 1, 1.5,
-                nbb, boundingRectangle));
-            g.Waves.Add(AttackWave.Final01((5 * boundingRectangle.Width / 6), (-50 - nbb.Height), 120, 200 * Settings.AlienShield, -3, 1, 1.5,
-                nbb, boundingRectangle));
-             g.Waves.Add(AttackWave.Final01((boundingRectangle.Width / 2), (-50 - nbb.Height), 120, 200 * Settings.AlienShield, -3, 1, 1.5,
-                nbb, boundingRectangle));
+            Bitmap bossBitmap = spriteBitmaps[6] as Bitmap;
+            g.Waves.Add(AttackWave.Final01((boundingRectangle.Width / 6), (-50 - bossBitmap.Height), 100, 200 * Settings.AlienShield, -3, 1, 1.5,
+                bossBitmap, boundingRectangle));
+            g.Waves.Add(AttackWave.Final01((5 * boundingRectangle.Width / 6), (-50 - bossBitmap.Height), 120, 200 * Settings.AlienShield, -3, 1, 1.5,
+                bossBitmap, boundingRectangle));
+             g.Waves.Add(AttackWave.Final01((boundingRectangle.Width / 2), (-50 - bossBitmap.Height), 120, 200 * Settings.AlienShield, -3, 1, 1.5,
+                bossBitmap, boundingRectangle));
                 for (int i = 1; i <= 6; i++)
                 {
             g.Waves.Add(AttackWave.FromAllSides(1, 10, 10, 10 * Settings.AlienShield, 20, 1, 1.0,

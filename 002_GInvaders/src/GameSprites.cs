@@ -420,7 +420,7 @@ namespace GInvaders
 	public class ShipSprite : BaseSprite
 	{
 		public	AnimatedBitmap SpriteAnimatedBitmap;
-		public	AnimatedBitmap ExplosionAnimatedBimap;
+		public	AnimatedBitmap ExplosionAnimatedBitmap;
         public  HelperSprite   helper;
 
 		private int				invulnerableLimit = 30;
@@ -525,11 +525,11 @@ namespace GInvaders
                 case (ShipSpriteStates.invisible):
                     break;
                 case (ShipSpriteStates.exploding):
-                    ExplosionAnimatedBimap.Draw(g, SpriteRectangle);
-                    ExplosionAnimatedBimap.FrameNo++;
+                    ExplosionAnimatedBitmap.Draw(g, SpriteRectangle);
+                    ExplosionAnimatedBitmap.FrameNo++;
                     // After the last explosion frame, a remaining life moves the ship to exploded
                     // and spends that life. With none left the ship goes invisible.
-                    if (ExplosionAnimatedBimap.FrameNo == 0)
+                    if (ExplosionAnimatedBitmap.FrameNo == 0)
                     {
                         if (Lives > 0)
                         {
@@ -692,7 +692,7 @@ namespace GInvaders
 			SpriteAnimatedBitmap = new AnimatedBitmap(inSpriteBitmap);
 			// The explosion sheet is shared, but each sprite wraps it in its own AnimatedBitmap,
 			// so explosion frames advance independently.
-			ExplosionAnimatedBimap = new AnimatedBitmap(Variables.explosionBitmap);
+			ExplosionAnimatedBitmap = new AnimatedBitmap(Variables.explosionBitmap);
             // The real frame size must be set before Reset, because Reset positions the ship from
             // its size.
             SpriteRectangle.Width = SpriteAnimatedBitmap.FrameWidth;
@@ -706,7 +706,7 @@ namespace GInvaders
     {
         public ShipSprite ship;
         public AnimatedBitmap SpriteAnimatedBitmap;
-        public AnimatedBitmap ExplosionAnimatedBimap;
+        public AnimatedBitmap ExplosionAnimatedBitmap;
         private Sound explodeSound;
 
         private ShipSpriteStates state;
@@ -806,10 +806,10 @@ namespace GInvaders
 					}
                     break;
 				case (ShipSpriteStates.exploding):
-                    ExplosionAnimatedBimap.Draw(g, SpriteRectangle);
-                    ExplosionAnimatedBimap.FrameNo++;
+                    ExplosionAnimatedBitmap.Draw(g, SpriteRectangle);
+                    ExplosionAnimatedBitmap.FrameNo++;
                     // After the last explosion frame the wingman stays invisible.
-                    if (ExplosionAnimatedBimap.FrameNo == 0)
+                    if (ExplosionAnimatedBitmap.FrameNo == 0)
                     {
                         State = ShipSpriteStates.invisible;
                     }
@@ -845,7 +845,7 @@ namespace GInvaders
             : base(new Rectangle(0, 0, 10, 10), inBoundingRectangle)
         {
             SpriteAnimatedBitmap = new AnimatedBitmap(inSpriteBitmap);
-			ExplosionAnimatedBimap = new AnimatedBitmap(Variables.explosionBitmap);
+			ExplosionAnimatedBitmap = new AnimatedBitmap(Variables.explosionBitmap);
 			explodeSound = Variables.explodeSound;
 			// Size is taken from the frame before Reset positions the wingman beside the ship.
 			this.SpriteRectangle.Width = this.SpriteAnimatedBitmap.FrameWidth;
@@ -935,7 +935,7 @@ namespace GInvaders
     public class BombSprite : BaseSprite
     {
         public AnimatedBitmap SpriteAnimatedBitmap;
-        public AnimatedBitmap ExplosionAnimatedBimap;
+        public AnimatedBitmap ExplosionAnimatedBitmap;
         public Sound          fireSound;
         public Sound          explodeSound;
 
@@ -973,7 +973,7 @@ namespace GInvaders
                 fireSound = Variables.fireSound;
                 explodeSound = Variables.explodeSound;
             }
-            ExplosionAnimatedBimap = new AnimatedBitmap(Variables.explosionBitmap);
+            ExplosionAnimatedBitmap = new AnimatedBitmap(Variables.explosionBitmap);
             Reset();
         }
 
@@ -989,15 +989,15 @@ namespace GInvaders
                 // The explosion is four times the bomb's size and is centred on the bomb's
                 // top-left corner. For example, an 8x8 bomb at (100,50) explodes over
                 // (84,34,32,32).
-                ExplosionAnimatedBimap.Draw(g,
+                ExplosionAnimatedBitmap.Draw(g,
                     new Rectangle(SpriteRectangle.X - this.SpriteRectangle.Width * 2,
                         SpriteRectangle.Y - this.SpriteRectangle.Height * 2,
                         this.SpriteRectangle.Width * 4,
                         this.SpriteRectangle.Height * 4));
-                ExplosionAnimatedBimap.FrameNo++;
+                ExplosionAnimatedBitmap.FrameNo++;
                 // When the explosion's last frame wraps to 0, the bomb becomes loaded and can be
                 // fired again.
-                if (ExplosionAnimatedBimap.FrameNo == 0)
+                if (ExplosionAnimatedBitmap.FrameNo == 0)
                 {
                     State = BombSpriteStates.loaded;
                 }

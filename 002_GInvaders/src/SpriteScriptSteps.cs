@@ -231,7 +231,7 @@ namespace GInvaders
     }
 
     /// <summary>Ends the sprite's part: it has left the screen and no longer counts as alive.</summary>
-    public class SppriteScriptStepStop : SpriteScriptStep
+    public class SpriteScriptStepStop : SpriteScriptStep
     {
         public override void Command(ScriptedSprite sprite)
         {
@@ -242,7 +242,7 @@ namespace GInvaders
     }
 
     /// <summary>Waits until every live sprite of the wave has come to this step.</summary>
-    public class SppriteScriptStepEveryoneHere : SpriteScriptStep
+    public class SpriteScriptStepEveryoneHere : SpriteScriptStep
     {
         public override void Command(ScriptedSprite sprite)
         {

@@ -254,7 +254,7 @@ namespace GInvaders
 
             // Speichern
             String _sSetting;
-            switch (Convert.ToInt32(Settings.AlienShield))
+            switch (Settings.AlienShield)
             {
                 case 1:
                     _sSetting = "easy";
@@ -272,7 +272,7 @@ namespace GInvaders
                     _sSetting = "medium";
                     break;
             }
-            xRoot.AppendChild(xSettings.CreateElement("option1")).InnerText = Convert.ToString(_sSetting);
+            xRoot.AppendChild(xSettings.CreateElement("option1")).InnerText = _sSetting;
             xRoot.SelectSingleNode("option1").Attributes.Append(xSettings.CreateAttribute("name")).InnerText = "difficulty";
             xRoot.AppendChild(xSettings.CreateElement("option2")).InnerText = Convert.ToString(this.StartMother.CalX);
             xRoot.SelectSingleNode("option2").Attributes.Append(xSettings.CreateAttribute("name")).InnerText = "calx";

@@ -16,8 +16,8 @@ namespace GInvaders
     {
         public const int Places = 10;
 
-        private frmMain StartMother;
-        private frmStart MotherMother;
+        private frmMain MainMother;
+        private frmStart StartMother;
         private bool _fExitAppOnClose = true;
         private readonly string[] sName = new string[Places];
         private readonly int[] iPunkte = new int[Places];
@@ -98,8 +98,8 @@ namespace GInvaders
         /// </summary>
         public void MyMother(frmMain frm, frmStart frm2)
         {
-            this.StartMother = frm;
-            this.MotherMother = frm2;
+            this.MainMother = frm;
+            this.StartMother = frm2;
             this.lblScore.Text = "Your score: " + Variables.Score;
             LoadHighScore();
             ShowList(Variables.Score <= iPunkte[Places - 1]);
@@ -195,9 +195,9 @@ namespace GInvaders
         private void btnBack_Click(object sender, EventArgs e)
         {
             this._fExitAppOnClose = false;
-            this.StartMother._fExitAppOnClose = false;
-            this.StartMother.Close();
-            this.MotherMother.Show();
+            this.MainMother._fExitAppOnClose = false;
+            this.MainMother.Close();
+            this.StartMother.Show();
             this.Close();
         }
 

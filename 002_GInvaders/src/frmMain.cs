@@ -95,14 +95,10 @@ namespace GInvaders
 		string sNextGalaxy = "You reached the ";
 		int NextLevel = 60;
 		string sNextLevel = "Level 1";
-		/// <summary>
-		/// These pool sizes (240, 240, 40, 20) are repeated as literal loop bounds below and must
-		/// stay in step with them.
-		/// </summary>
-		MissileSprite[] missile=new MissileSprite[240];
-		MissileSprite[] AlienMissile = new MissileSprite[240];
-		BombSprite[] bombs = new BombSprite[40];
-		ShieldWeaponSprite[] ShieldWeapon = new ShieldWeaponSprite[20];
+		MissileSprite[] missile=new MissileSprite[Settings.MaxMissiles];
+		MissileSprite[] AlienMissile = new MissileSprite[Settings.MaxAlienMissiles];
+		BombSprite[] bombs = new BombSprite[Settings.MaxBombs];
+		ShieldWeaponSprite[] ShieldWeapon = new ShieldWeaponSprite[Settings.MaxShieldWeapons];
 		ArrayList alienBitmaps = new ArrayList();
 		ArrayList finalOpponents = new ArrayList();
 		Sensors.IGSensor mySensor = Sensors.GSensorFactory.CreateGSensor();
@@ -271,7 +267,7 @@ namespace GInvaders
 		void initBackgroundStars()
 		{
 			BackgroundStarSprites.Clear();
-			for (int i = 0; i < 10; ++i) 
+			for (int i = 0; i < Settings.NoOfBackgroundStars; ++i) 
 			{
 				BackgroundStarSprites.Add( new BackgroundStarSprite(this.ClientRectangle) );
 			}
@@ -407,17 +403,17 @@ namespace GInvaders
 			Variables.Closed=false;
 			int i;
 
-			for (i = 0; i < 20; i++) 
+			for (i = 0; i < Settings.MaxShieldWeapons; i++) 
 			{
 				this.ShieldWeapon[i] = null;
 				
 			}
-			for (i = 0; i < 255; i++) 
+			for (i = 0; i < Settings.MaxAlienSprites; i++) 
 			{
 				if (Variables.AlienSprites[i] != null)
 				{
 					Variables.AlienSprites[i].SpriteAnimatedBitmap.SpriteBitmap.Dispose();
-					Variables.AlienSprites[i].ExplosionAnimatedBimap.SpriteBitmap.Dispose();
+					Variables.AlienSprites[i].ExplosionAnimatedBitmap.SpriteBitmap.Dispose();
 				}
 				
 				Variables.AlienSprites[i] = null;
@@ -567,7 +563,7 @@ namespace GInvaders
 			
 			int i=gameLevels.IndexOf(currentLevel);
 			i++;
-			for (int j = 0; j < 255; j++) 
+			for (int j = 0; j < Settings.MaxAlienSprites; j++) 
 			{
 				Variables.AlienSprites[j] = null;
 			}
@@ -646,7 +642,7 @@ namespace GInvaders
 			int x=0,y=0;
 
 			//Check our missiles first
-			for (int i=0; i<240; i++) 
+			for (int i=0; i<Settings.MaxMissiles; i++) 
 			{
 				// Our missiles
 				if (missile[i] != null && missile[i].State == MissileSpriteStates.flying) 
@@ -722,7 +718,7 @@ namespace GInvaders
 			}
 
 			//Cross check our bombs
-			for (int i=0; i<40; i++) 	
+			for (int i=0; i<Settings.MaxBombs; i++) 	
 			{
 				if (bombs[i] != null && bombs[i].State == BombSpriteStates.loaded) 
 				{
@@ -814,7 +810,7 @@ namespace GInvaders
 		/// scores 10.
 		/// </summary>
 		void checkShieldWeaponUp() {
-			for (int i=0; i<20; i++) 
+			for (int i=0; i<Settings.MaxShieldWeapons; i++) 
 			{
 				if (ShieldWeapon[i] != null && ShieldWeapon[i].State == ShieldSpriteState.alive) 
 				{
@@ -827,12 +823,12 @@ namespace GInvaders
 							sConsole="Weapon Upgrade (+10)";
 							int iConsole=NextConsoleIndex();
 							Variables.Console[iConsole]=sConsole;
-							Variables.ConsoleInt[iConsole]=40;
+							Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 							if (helper == null || (helper != null && helper.State == ShipSpriteStates.invisible))
 							{
 								Variables.WeaponCount=Variables.WeaponCount+1;
 							}
-							if (Variables.WeaponCount % 10 ==0) 
+							if (Variables.WeaponCount % Settings.NewHelperEveryW ==0) 
 							{
 								if (helper == null) 
 								{
@@ -840,7 +836,7 @@ namespace GInvaders
 									sConsole="New helper ship";
 									iConsole=NextConsoleIndex();
 									Variables.Console[iConsole]=sConsole;
-									Variables.ConsoleInt[iConsole]=40;
+									Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 									PlayerSprites.Add(helper);
 									Variables.IsHelperShip=true;
 									ship.helper=helper;
@@ -852,7 +848,7 @@ namespace GInvaders
 									sConsole="New helper ship";
 									iConsole=NextConsoleIndex();
 									Variables.Console[iConsole]=sConsole;
-									Variables.ConsoleInt[iConsole]=40;
+									Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 									PlayerSprites.Add(helper);
 									Variables.IsHelperShip=true;
 									ship.helper=helper;
@@ -866,14 +862,14 @@ namespace GInvaders
 							sConsole="Shield Upgrade (+10)";
 							int iConsole=NextConsoleIndex();
 							Variables.Console[iConsole]=sConsole;
-							Variables.ConsoleInt[iConsole]=40;
+							Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 							Variables.ShieldCount=Variables.ShieldCount+1;
-							if (Variables.ShieldCount % 25 ==0) 
+							if (Variables.ShieldCount % Settings.NewShipEveryShield ==0) 
 							{
 								sConsole="Extra ship";
 								iConsole=NextConsoleIndex();
 								Variables.Console[iConsole]=sConsole;
-								Variables.ConsoleInt[iConsole]=40;
+								Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 								ship.Lives++;
 							}
 						}
@@ -975,7 +971,7 @@ namespace GInvaders
 		/// </summary>
 		int NextMissileIndex() 
 		{
-			for (int i = 0; i < 240; i++) 
+			for (int i = 0; i < Settings.MaxMissiles; i++) 
 			{
 				if (missile[i] == null || missile[i].State == MissileSpriteStates.loaded)
 					return i;
@@ -987,7 +983,7 @@ namespace GInvaders
 		/// </summary>
 		int NextBombIndex() 
 		{
-			for (int i = 0; i < 40; i++) 
+			for (int i = 0; i < Settings.MaxBombs; i++) 
 			{
 				if (bombs[i] == null || bombs[i].State == BombSpriteStates.loaded)
 					return i;
@@ -1012,7 +1008,7 @@ namespace GInvaders
 		/// </summary>
 		int NextAlienMissileIndex() 
 		{
-			for (int i = 0; i < 240; i++) 
+			for (int i = 0; i < Settings.MaxAlienMissiles; i++) 
 			{
 				if (AlienMissile[i] == null || AlienMissile[i].State == MissileSpriteStates.loaded)
 					return i;
@@ -1025,7 +1021,7 @@ namespace GInvaders
 		/// </summary>
 		int NextShieldWeaponIndex() 
 		{
-			for (int i = 0; i < 20; i++) 
+			for (int i = 0; i < Settings.MaxShieldWeapons; i++) 
 			{
 				if (ShieldWeapon[i] == null || ShieldWeapon[i].State == ShieldSpriteState.invisible)
 					return i;
@@ -1062,7 +1058,7 @@ namespace GInvaders
 			sConsole="Bomb fired (-100)";
 			int iConsole=NextConsoleIndex();
 			Variables.Console[iConsole]=sConsole;
-			Variables.ConsoleInt[iConsole]=40;
+			Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 
 
 		}
@@ -1294,7 +1290,7 @@ namespace GInvaders
 				for (int j=1; j<= i; j++)
 				{
 					Variables.Score++;
-					if (Variables.Score>0 && Variables.Score%500 == 0) 
+					if (Variables.Score>0 && Variables.Score%Settings.BombEveryPoints == 0) 
 					{
 						if (Variables.BombsBonus.Count>0)
 						{
@@ -1313,7 +1309,7 @@ namespace GInvaders
 								sConsole="Bomb received";
 								int iConsole=NextConsoleIndex();
 								Variables.Console[iConsole]=sConsole;
-								Variables.ConsoleInt[iConsole]=40;
+								Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 							}
 						}
 						else
@@ -1323,7 +1319,7 @@ namespace GInvaders
 							sConsole="Bomb received";
 							int iConsole=NextConsoleIndex();
 							Variables.Console[iConsole]=sConsole;
-							Variables.ConsoleInt[iConsole]=40;
+							Variables.ConsoleInt[iConsole]=Settings.ConsoleInt;
 						}
 					}
 				}
@@ -1518,7 +1514,7 @@ namespace GInvaders
 		/// </summary>
 		private int GetMissiles() {
 			int i=0;
-			for (int j = 0; j < 240; j++) 
+			for (int j = 0; j < Settings.MaxMissiles; j++) 
 			{
 				if (missile[j] != null && missile[j].State == MissileSpriteStates.flying) {
 					i+=missile[j].MissileDivide;
@@ -1867,10 +1863,10 @@ namespace GInvaders
 			tmrStartScreenUpdate.Enabled = false;
 			tmrEndScreenUpdate.Enabled = false;
 			this._fExitAppOnClose=false;
-			frmHighscore hiform=new frmHighscore();
-			hiform.MyMother(this, StartMother);
-			hiform.Activate();
-			hiform.Visible = true;
+			frmHighscore HighscoreForm=new frmHighscore();
+			HighscoreForm.MyMother(this, StartMother);
+			HighscoreForm.Activate();
+			HighscoreForm.Visible = true;
 		}
 
 		/// <summary>

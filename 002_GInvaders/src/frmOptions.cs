@@ -232,7 +232,7 @@ namespace GInvaders
 			StartMother = frm;
 
 			//Show Settings
-			switch(Convert.ToInt32(Settings.AlienShield)){
+			switch(Settings.AlienShield){
 				case 1:
 					cmbDiff.SelectedItem = "easy";
 					break;
@@ -330,7 +330,7 @@ namespace GInvaders
 			xDoc.AppendChild(xNode);
 
 			//---
-			xNode.AppendChild(xDoc.CreateElement("option1")).InnerText = Convert.ToString(cmbDiff.Text);
+			xNode.AppendChild(xDoc.CreateElement("option1")).InnerText = cmbDiff.Text;
 			// Each optionN name is unique, so SelectSingleNode returns the element just appended.
 			xNode.SelectSingleNode("option1").Attributes.Append(xDoc.CreateAttribute("name")).InnerText = "difficulty";
 			xNode.AppendChild(xDoc.CreateElement("option2")).InnerText = Convert.ToString(StartMother.CalX);

@@ -99,13 +99,13 @@ namespace GInvaders
         /// <summary>
         /// next level!
         /// </summary>
-        /// <param name="frmLu"></param>
-		public void NextGalaxy(frmMain frmLu)
+        /// <param name="frmFinished"></param>
+		public void NextGalaxy(frmMain frmFinished)
 		{
             Variables.GalaxyFreed = false; //Reset laser gun :-)
             Variables.GalaxyFreedi = 60;
 
-            frmLu.Close();
+            frmFinished.Close();
             frmMain frmGame = new frmMain();
             frmGame.MyMother(this);
             frmGame.Show();
@@ -114,10 +114,10 @@ namespace GInvaders
         /// <summary>
         /// the user died :-(
         /// </summary>
-        /// <param name="frmLu"></param>
-		public void CloseMain(frmMain frmLu)
+        /// <param name="frmFinished"></param>
+		public void CloseMain(frmMain frmFinished)
 		{
-			frmLu.Close();
+			frmFinished.Close();
 		}
         #endregion
         /// <summary>
