@@ -5,13 +5,6 @@ Option Strict
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-#Region " Windows Form Designer generated code "
-
-    'Required for Windows Form Designer support
-
-#End Region
-
-
     Private Sub PopulateForm()
 
         Dim intValuesIn(15) As Integer 'temp array used to receive values to populate

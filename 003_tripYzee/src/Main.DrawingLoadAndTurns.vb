@@ -34,7 +34,7 @@ Partial Public Class Main
     End Property
 
 #Region "Content Drawing of the Form"
-    Private Sub Form1_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
+    Private Sub Main_Paint(ByVal sender As Object, ByVal e As System.Windows.Forms.PaintEventArgs) Handles Me.Paint
         ' SF is the drawing scale factor, capped at 2. CInt rounds, so 96 dpi gives 1, 144 dpi
         ' gives 2 (1.5 rounds to even) and 192 dpi gives 2.
         SF = CInt(e.Graphics.DpiX / 96)
@@ -396,7 +396,7 @@ Partial Public Class Main
         End If
         Return bolRet
     End Function
-    Private Sub Form1_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub Main_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         bolWM5 = isWM5()
         FullForm()
         ' This recomputes SF from the form width, so 240 gives 1 and 480 gives 2. Anything wider

@@ -580,4 +580,79 @@ Partial Public Class Main
         End If
     End Sub
 
+    ''' <summary>
+    ''' Scores the Yzee box of column 1 (or 4). Unlike the other boxes, it is not gated on empty
+    ''' text. It is locked only when row 12 already holds a positive score and either TripPanels is
+    ''' 3 or BolYBonus is False. Otherwise ScoreYzee's result replaces the stored value.
+    ''' </summary>
+    Private Sub txtSYZ_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSYZ.GotFocus
+        ' Without a roll there are no dice to score, so focus is moved off the box and nothing is
+        ' written.
+        If intRollCount > 0 Then
+            Dim intCol As Integer = 1
+            Dim intRowTotal(15) As Integer
+            If intPlayerTurn * TripPanels = 6 Then
+                intCol = 4
+            End If
+            ' Both branches test the stored score, not the box text, so a zero in row 12 leaves
+            ' the box open.
+            If TripPanels = 3 And arrScores(intCol, 12) > 0 Then
+                btnRoll.Focus()
+            ElseIf Not (BolYBonus) And arrScores(intCol, 12) > 0 Then
+                btnRoll.Focus()
+            Else
+                ' Taken before the write, so it holds the scores as they stood before this box
+                ' changed.
+                arrPrevious = GetCurrentValues(arrScores)
+                arrScores(intCol, 12) = ScoreYzee(txtSYZ)
+                txtSYZ.Text = CStr(arrScores(intCol, 12))
+                ' Copies the whole column, rows 0 to 15, into the 16-element array that the total
+                ' functions read.
+                For intRow As Integer = 0 To 15
+                    intRowTotal(intRow) = arrScores(intCol, intRow)
+                Next
+                txtSTo.Text = CStr(ColumnTotal(intRowTotal))
+                ' The total is passed as read back from the text box, so it always matches what is
+                ' displayed.
+                SetTripScores(CInt(txtSTo.Text), intCol)
+                ' The colour is derived from the current BackColor. This call must stay before the
+                ' assignment below, or TextBoxFillColor would receive the already changed colour.
+                AnimateBoxScore(txtSYZ, TextBoxFillColor(txtSYZ.BackColor))
+                txtSYZ.BackColor = TextBoxFillColor(txtSYZ.BackColor)
+                ' Runs only after the score and all totals are stored.
+                ResetDice()
+            End If
+        Else
+            btnRoll.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Scores row 13 of column 1 (or 4) with DiceTotal(13, False). Only an empty box is scored, and
+    ''' only after at least one roll. A filled box sends focus back to btnRoll, so its score is
+    ''' never overwritten.
+    ''' </summary>
+    Private Sub txtSCH_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtSCH.GotFocus
+        If txtSCH.Text = "" And intRollCount > 0 Then
+            Dim intCol As Integer = 1
+            Dim intRowTotal(15) As Integer
+            If intPlayerTurn * TripPanels = 6 Then
+                intCol = 4
+            End If
+            arrPrevious = GetCurrentValues(arrScores)
+            arrScores(intCol, 13) = DiceTotal(13, False)
+            txtSCH.Text = CStr(arrScores(intCol, 13))
+            For intRow As Integer = 0 To 15
+                intRowTotal(intRow) = arrScores(intCol, intRow)
+            Next
+            txtSTo.Text = CStr(ColumnTotal(intRowTotal))
+            SetTripScores(CInt(txtSTo.Text), intCol)
+            AnimateBoxScore(txtSCH, TextBoxFillColor(txtSCH.BackColor))
+            txtSCH.BackColor = TextBoxFillColor(txtSCH.BackColor)
+            ResetDice()
+        Else
+            btnRoll.Focus()
+        End If
+    End Sub
+
 End Class

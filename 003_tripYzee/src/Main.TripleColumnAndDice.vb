@@ -1,13 +1,93 @@
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-
-
-#Region " COMPUTER GENERATED SECTION - DO NOT MODIFY CODE "
-
-#End Region
-
 #Region " EVENT HANDLERS FOR UPPER SECTION "
+
+    ''' <summary>
+    ''' Row 0 of column 3 (or 6), scored with face 1. This updates txtTTo, txtTB and lblTTT in the
+    ''' same order as the DB column.
+    ''' </summary>
+    Private Sub txtT1_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT1.GotFocus
+        If txtT1.Text = "" And intRollCount > 0 Then
+            Dim intCol As Integer = 3
+            Dim intRowTotal(15) As Integer
+            If intPlayerTurn * TripPanels = 6 Then
+                intCol = 6
+            End If
+            arrPrevious = GetCurrentValues(arrScores)
+            arrScores(intCol, 0) = DiceTotal(1, False)
+            txtT1.Text = CStr(arrScores(intCol, 0))
+            For intRow As Integer = 0 To 15
+                intRowTotal(intRow) = arrScores(intCol, intRow)
+            Next
+            txtTTo.Text = CStr(ColumnTotal(intRowTotal))
+            ' Row 6 is read after ColumnTotal has run on this column's copy.
+            txtTB.Text = CStr(intRowTotal(6))
+            lblTTT.Text = CStr(ColumnTopTotal(intRowTotal))
+            SetTripScores(CInt(txtTTo.Text), intCol)
+            AnimateBoxScore(txtT1, TextBoxFillColor(txtT1.BackColor))
+            txtT1.BackColor = TextBoxFillColor(txtT1.BackColor)
+            ResetDice()
+        Else
+            btnRoll.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Row 1 of column 3 (or 6), scored with face 2.
+    ''' </summary>
+    Private Sub txtT2_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT2.GotFocus
+        If txtT2.Text = "" And intRollCount > 0 Then
+            Dim intCol As Integer = 3
+            Dim intRowTotal(15) As Integer
+            If intPlayerTurn * TripPanels = 6 Then
+                intCol = 6
+            End If
+            arrPrevious = GetCurrentValues(arrScores)
+            arrScores(intCol, 1) = DiceTotal(2, False)
+            txtT2.Text = CStr(arrScores(intCol, 1))
+            For intRow As Integer = 0 To 15
+                intRowTotal(intRow) = arrScores(intCol, intRow)
+            Next
+            txtTTo.Text = CStr(ColumnTotal(intRowTotal))
+            txtTB.Text = CStr(intRowTotal(6))
+            lblTTT.Text = CStr(ColumnTopTotal(intRowTotal))
+            SetTripScores(CInt(txtTTo.Text), intCol)
+            AnimateBoxScore(txtT2, TextBoxFillColor(txtT2.BackColor))
+            txtT2.BackColor = TextBoxFillColor(txtT2.BackColor)
+            ResetDice()
+        Else
+            btnRoll.Focus()
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Row 2 of column 3 (or 6), scored with face 3.
+    ''' </summary>
+    Private Sub txtT3_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT3.GotFocus
+        If txtT3.Text = "" And intRollCount > 0 Then
+            Dim intCol As Integer = 3
+            Dim intRowTotal(15) As Integer
+            If intPlayerTurn * TripPanels = 6 Then
+                intCol = 6
+            End If
+            arrPrevious = GetCurrentValues(arrScores)
+            arrScores(intCol, 2) = DiceTotal(3, False)
+            txtT3.Text = CStr(arrScores(intCol, 2))
+            For intRow As Integer = 0 To 15
+                intRowTotal(intRow) = arrScores(intCol, intRow)
+            Next
+            txtTTo.Text = CStr(ColumnTotal(intRowTotal))
+            txtTB.Text = CStr(intRowTotal(6))
+            lblTTT.Text = CStr(ColumnTopTotal(intRowTotal))
+            SetTripScores(CInt(txtTTo.Text), intCol)
+            AnimateBoxScore(txtT3, TextBoxFillColor(txtT3.BackColor))
+            txtT3.BackColor = TextBoxFillColor(txtT3.BackColor)
+            ResetDice()
+        Else
+            btnRoll.Focus()
+        End If
+    End Sub
 
     Private Sub txtT4_GotFocus(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtT4.GotFocus
 
@@ -23,7 +103,7 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             ' The column index is the box number minus one, so the fours box is column 3, while
             ' DiceTotal takes the box number itself. This must run after the arrPrevious snapshot,
@@ -32,9 +112,9 @@ Partial Public Class Main
             txtT4.Text = arrScores(intPanel, 3)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             ' The total goes through the text box and back to Integer for SetTripScores, so this
@@ -70,15 +150,15 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             arrScores(intPanel, 4) = DiceTotal(5, False)
             txtT5.Text = arrScores(intPanel, 4)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -108,15 +188,15 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             arrScores(intPanel, 5) = DiceTotal(6, False)
             txtT6.Text = arrScores(intPanel, 5)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -146,7 +226,7 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             ' Lower boxes follow the same rule, column = box number minus one; lblTTT is left
             ' unchanged here.
@@ -154,9 +234,9 @@ Partial Public Class Main
             txtT3K.Text = arrScores(intPanel, 7)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -185,15 +265,15 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             arrScores(intPanel, 8) = DiceTotal(8, False)
             txtT4K.Text = arrScores(intPanel, 8)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -222,15 +302,15 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             arrScores(intPanel, 9) = DiceTotal(9, False)
             txtTFH.Text = arrScores(intPanel, 9)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -259,15 +339,15 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             arrScores(intPanel, 10) = DiceTotal(10, False)
             txtTSS.Text = arrScores(intPanel, 10)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -296,15 +376,15 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6 'score on bottom panel if solo game
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             arrScores(intPanel, 11) = DiceTotal(11, False)
             txtTLS.Text = arrScores(intPanel, 11)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -342,7 +422,7 @@ Partial Public Class Main
             Else
 
                 'save array before data entry for RePopulateForm
-                arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+                arrPrevious = GetCurrentValues(arrScores)
 
                 ' The stored value is whatever ScoreYzee returns; nothing is added to the old
                 ' value at this point.
@@ -350,9 +430,9 @@ Partial Public Class Main
                 txtTYZ.Text = arrScores(intPanel, 12)
 
                 'copy only one row of panel scores into second array
-                Dim iCensus As Integer
-                For iCensus = 0 To 15
-                    arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+                Dim intRow As Integer
+                For intRow = 0 To 15
+                    arrScoresRow(intRow) = arrScores(intPanel, intRow)
                 Next
 
                 txtTTo.Text = ColumnTotal(arrScoresRow)
@@ -383,15 +463,15 @@ Partial Public Class Main
             If intPlayerTurn * TripPanels = 6 Then intPanel = 6
 
             'save array before data entry for RePopulateForm
-            arrPrevious = CType(GetCurrentValues(CType(arrScores, Integer(,))), Integer(,))
+            arrPrevious = GetCurrentValues(arrScores)
 
             arrScores(intPanel, 13) = DiceTotal(13, False)
             txtTCH.Text = arrScores(intPanel, 13)
 
             'copy only one row of panel scores into second array
-            Dim iCensus As Integer
-            For iCensus = 0 To 15
-                arrScoresRow(iCensus) = arrScores(intPanel, iCensus)
+            Dim intRow As Integer
+            For intRow = 0 To 15
+                arrScoresRow(intRow) = arrScores(intPanel, intRow)
             Next
 
             txtTTo.Text = ColumnTotal(arrScoresRow)
