@@ -502,14 +502,11 @@ Partial Public Class Main
 
     Private Function CheckExtDice0() As Bitmap
 
-        Dim DiceImg0 As Bitmap
         ' dice0.gif is optional; without it the result is Nothing and GetPicture falls back to the
         ' built-in blank face.
         Dim fileName0 As String = IO.Path.Combine(fullappPath, "dice0.gif")
 
-        DiceImg0 = CreateBitmapFromFile(Nothing, fileName0)
-
-        CheckExtDice0 = DiceImg0
+        CheckExtDice0 = CreateBitmapFromFile(Nothing, fileName0)
 
     End Function
 
@@ -520,8 +517,7 @@ Partial Public Class Main
         ' Number 0 is the blank face; a loaded external dice0.gif overrides the built-in one.
         ' Otherwise numbers 0 and 10 always come from resources, never from a skin.
         If Number = 0 And Not (ExtDice0 Is Nothing) Then
-            DiceImg = ExtDice0
-            GetPicture = DiceImg
+            GetPicture = ExtDice0
 
         ElseIf Number = 0 Or Number = 10 Then
             GetPicture = LoadImageFromResource(Number)
@@ -584,7 +580,7 @@ Partial Public Class Main
 
         ' The resource prefix is the assembly's simple name, the text before the first comma of
         ' FullName: an assembly named X yields X.dice13.gif for Number 13.
-        Dim appName As String = System.Reflection.Assembly.GetExecutingAssembly().FullName.ToString
+        Dim appName As String = System.Reflection.Assembly.GetExecutingAssembly().FullName
         Dim arrParts() As String = Split(appName, ",", , CompareMethod.Binary)
         appName = arrParts(0)
         Dim imageName As String = appName & ".dice" & Number & ".gif"
@@ -609,7 +605,7 @@ Partial Public Class Main
 
     Private Function LoadResourceImage(ByVal FileName As String) As System.Drawing.Image
 
-        Dim appName As String = System.Reflection.Assembly.GetExecutingAssembly().FullName.ToString
+        Dim appName As String = System.Reflection.Assembly.GetExecutingAssembly().FullName
         Dim arrParts() As String = Split(appName, ",", , CompareMethod.Binary)
         appName = arrParts(0)
         ' Same lookup as LoadImageFromResource, but FileName must include its extension.
