@@ -25,7 +25,7 @@ namespace GInvaders
             this.NoOfSprites = inNoOfSprites;
             this.SpriteValue = inSpriteValue;
             // The explosion sound plays once per wave built, not once per sprite.
-            if (Settings.PlaySound == true) new Sound("GInvaders.sfx.explosion.wav");
+            if (Settings.PlaySound == true) new Sound(Settings.SoundResourceLoc + Settings.DestroyedSound);
             for (int i = 0; i < this.NoOfSprites; i++)
             {
                 // Variables.AlienSpritesIndex is left pointing at the last slot filled. Final02

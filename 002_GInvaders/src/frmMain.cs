@@ -236,7 +236,7 @@ namespace GInvaders
 		Bitmap getBitmapResource(string name)
 		{
 			
-			string fullname = "GInvaders.gfx." + name;
+			string fullname = Settings.ImageResourceLoc + name;
 			Stream s = assembly.GetManifestResourceStream(fullname);
 			
 
@@ -278,7 +278,7 @@ namespace GInvaders
 			
 			PlayerSprites.Clear();
 			
-			ship = new ShipSprite(getBitmapResource("ship.png"), GameArea);
+			ship = new ShipSprite(getBitmapResource(Settings.ShipImageFilename), GameArea);
 			PlayerSprites.Add(ship);
 			
 			ScriptedSprite.ship = ship;
@@ -1983,7 +1983,7 @@ namespace GInvaders
 				// joined by commas ("0" when there are none), shield count, weapon count, helper
 				// flag, MaxShots and AlienShield. The whole line is encrypted with 3DES before it
 				// is written.
-				string sData="SaveGame; 0.8.1;";
+				string sData="SaveGame; " + Settings.Version + ";";
 				if (LastVariables.ShipWeaponColor == Color.Yellow)
 				{
 					sData+="yellow;";

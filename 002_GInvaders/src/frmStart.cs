@@ -42,16 +42,16 @@ namespace GInvaders
 		{
 			InitializeComponent();		
 			LoadOptions();
-			this.lblVersion.Text = "Version 0.8.1";
+			this.lblVersion.Text = "Version " + Settings.Version;
 			if(Settings.Debug)
             {
 				this.lblVersion.Text += " - debug mode";
 			}
 			//Sounds
-			Variables.explodeSound = new Sound("GInvaders.sfx.explosion.wav");
-			Variables.fireSound = new Sound("GInvaders.sfx.shot.wav");
-			Variables.fireAlienSound = new Sound("GInvaders.sfx.shot_alien.wav");
-			Variables.explosionBitmap = getBitmapResource("explosion.png");
+			Variables.explodeSound = new Sound(Settings.SoundResourceLoc + Settings.DestroyedSound);
+			Variables.fireSound = new Sound(Settings.SoundResourceLoc + Settings.ShotSound);
+			Variables.fireAlienSound = new Sound(Settings.SoundResourceLoc + Settings.AlienShotSound);
+			Variables.explosionBitmap = getBitmapResource(Settings.ExplosionImageFilename);
 		}
         #region private functions
         #region methods
@@ -63,7 +63,7 @@ namespace GInvaders
         private System.Drawing.Bitmap getBitmapResource(string name)
         {
             Assembly a = System.Reflection.Assembly.GetExecutingAssembly();
-            string sInput = "GInvaders.gfx." + name;
+            string sInput = Settings.ImageResourceLoc + name;
             System.IO.Stream s;
             s = a.GetManifestResourceStream(sInput);
             System.Drawing.Bitmap b = new Bitmap(s);
